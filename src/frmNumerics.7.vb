@@ -4,10 +4,6 @@ Imports Engineering.Messages
 Partial Public Class frmNumerics
     Inherits System.Windows.Forms.Form
 
-    Public Shared Property F1 As frmNewton
-    Public Shared Property F2 As frmHeun
-    Public Shared Property F3 As frmRK4
-
 #Region "Formularies"
 
     Private Sub ResizeTables()

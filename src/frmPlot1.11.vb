@@ -5,6 +5,9 @@ Imports GraphingLibrary
 Partial Public Class frmPlot1
     Inherits System.Windows.Forms.Form
 
+    ' Index of the last equation; NUMBER_OF_ODES + 1 is t.
+    Private Const NUMBER_OF_ODES As Integer = frmSystems.NO_VARIABLES - 1
+
 #Region " Declarations "
 
     '____________________________________________________________
@@ -324,9 +327,9 @@ Partial Public Class frmPlot1
         SaveEnvironment()
     End Sub
     Private Sub SaveEnvironment()
-        Dim FileOps1 As GraphingLibrary.FileOps
+        Dim FileOps1 As FileOps
         Dim strEnvironment As String
-        FileOps1 = New GraphingLibrary.FileOps(Systems.frmSystems.mstrFileExtensionEnv1, Systems.frmSystems.mstrTITLE, Me.SaveFileDialog1)
+        FileOps1 = New FileOps(Systems.frmSystems.mstrFileExtensionEnv1, Systems.frmSystems.mstrTITLE, Me.SaveFileDialog1)
         strEnvironment = Common.ConstructEnvStringToSave(1)
         strEnvironment &= AddExtraData()
         FileOps1.TextSave = strEnvironment

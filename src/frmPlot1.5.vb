@@ -209,11 +209,11 @@ Partial Public Class frmPlot1
     ''' Items are t, u, v, w, x, y, z, so index 0 is t. Per its tooltip this box sets the vertical
     ''' axis. It sits left of the "vs" label, so the header reads vertical vs horizontal.
     ''' </summary>
-    Private WithEvents cboDependentVariable As System.Windows.Forms.ComboBox
+    Friend WithEvents cboDependentVariable As System.Windows.Forms.ComboBox
     ''' <summary>
     ''' Same item list as cboDependentVariable. Per its tooltip this box sets the horizontal axis.
     ''' </summary>
-    Private WithEvents cboIndependentVariable As System.Windows.Forms.ComboBox
+    Friend WithEvents cboIndependentVariable As System.Windows.Forms.ComboBox
     Private WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Private WithEvents lblTimeDirection As System.Windows.Forms.Label
     Private WithEvents lblTime As System.Windows.Forms.Label

@@ -9,6 +9,14 @@ Imports System.Windows.Forms
 Partial Public Class frmPlot1
     Inherits System.Windows.Forms.Form
 
+    ' Indices of the variable boxes (u to z), and letter offsets from "a" of the parameter boxes
+    ' (e is the constant); TI indexes the t limits, TI0 and TI1 the t0 and t1 boxes.
+    Private Const UI As Integer = 0, VI As Integer = 1, WI As Integer = 2, XI As Integer = 3, YI As Integer = 4, ZI As Integer = 5
+    Private Const AI As Integer = 0, BI As Integer = 1, CI As Integer = 2, DI As Integer = 3, FI As Integer = 5, GI As Integer = 6
+    Private Const HI As Integer = 7, II As Integer = 8, JI As Integer = 9, KI As Integer = 10, LI As Integer = 11, MI As Integer = 12
+    Private Const NI As Integer = 13, OI As Integer = 14, PI As Integer = 15, QI As Integer = 16, RI As Integer = 17
+    Private Const TI As Integer = 6, TI0 As Integer = 6, TI1 As Integer = 7
+
     Private Sub frmPlot1_Load(ByVal sender As Object, _
     ByVal e As System.EventArgs) Handles MyBase.Load
         '-----------------------------------------------------

@@ -750,6 +750,12 @@ Partial Public Class frmPlot2
         Reinitialize()
     End Sub
 
+    Private Enum TabPageNumbers
+        CommandTab = 0
+        Parameters = 1
+        System = 2
+    End Enum
+
     Private Sub mnuGoToCommandTab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGoToCommandTab.Click
         TabControl1.SelectedIndex = TabPageNumbers.CommandTab
     End Sub

@@ -320,12 +320,12 @@ Partial Public Class frmPlot2
                 Call AddToStack1(mtxtXMin.Text, mtxtXMax.Text, mtxtYMin.Text, mtxtYMax.Text)
                 Call ConvertWorldToPixels(CDbl(mstrXMouseCoordinate1), CDbl(mstrYMouseCoordinate1), _
                                             sngRestrictX, sngRestrictY, _
-                                            XMin1, XMax1, YMin1, YMax1)
+                                            global_XMin1, global_XMax1, global_YMin1, global_YMax1)
             Case blnInPlot2
                 Call AddToStack2(mtxtXMin.Text, mtxtXMax.Text, mtxtYMin.Text, mtxtYMax.Text)
                 Call ConvertWorldToPixels(CDbl(mstrXMouseCoordinate2), CDbl(mstrYMouseCoordinate2), _
                                             sngRestrictX, sngRestrictY, _
-                                            XMin2, XMax2, YMin2, YMax2)
+                                            global_XMin2, global_XMax2, global_YMin2, global_YMax2)
         End Select
 
         'Determine how far to drag the axes
@@ -566,13 +566,13 @@ Partial Public Class frmPlot2
 
         ' The number of decimals is the selected index plus one, so index 0 gives 1 place. All
         ' four variable combo boxes need a selected item.
-        strLabel = LabelGenerate.ConstructLabelString(XMin1, XMax1, cboIndependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        strLabel = LabelGenerate.ConstructLabelString(global_XMin1, global_XMax1, cboIndependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLowerMiddle(G1, strLabel, mintPlotWidth, mintPlotHeight)
-        strLabel = LabelGenerate.ConstructLabelString(YMin1, YMax1, cboDependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        strLabel = LabelGenerate.ConstructLabelString(global_YMin1, global_YMax1, cboDependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLeftMiddleUp(G1, strLabel, mintPlotHeight)
-        strLabel = LabelGenerate.ConstructLabelString(XMin2, XMax2, cboIndependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        strLabel = LabelGenerate.ConstructLabelString(global_XMin2, global_XMax2, cboIndependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLowerMiddle(G2, strLabel, mintPlotWidth, mintPlotHeight)
-        strLabel = LabelGenerate.ConstructLabelString(YMin2, YMax2, cboDependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        strLabel = LabelGenerate.ConstructLabelString(global_YMin2, global_YMax2, cboDependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLeftMiddleUp(G2, strLabel, mintPlotHeight)
     End Sub
 

@@ -286,8 +286,8 @@ Partial Public Class frmPlot2
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         ' THIS FORM *MUST* BE UNLOADED OR MANY PROBLEMS OCCUR. 
-        ShowButtons(frmSystems.mbtnPlot2, frmSystems.mbtnPlot4)
-        ShowMenus(frmSystems.mmnu2, frmSystems.mmnu4)
+        HideControls.ShowButtons(frmSystems.mbtnPlot2, frmSystems.mbtnPlot4)
+        HideControls.ShowMenus(frmSystems.mmnu2, frmSystems.mmnu4)
         frmSystems.OneODEChecked()
         frmSystems.mgrpNumericalOperations.Enabled = True
         Me.Close()

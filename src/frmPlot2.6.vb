@@ -143,8 +143,8 @@ Partial Public Class frmPlot2
         lblY.Text = strDependent
         mblnTimeUsed1 = False
         'Dependent variables first.
-        If Not IdentifyDependentVariables(strDependent, YMin1, YMax1, mtxt_YMin1, mtxt_YMax1, mblnTimeUsed1, mintYIndex1, lblYMinGraph1, lblYMaxGraph1) Then Exit Sub
-        If Not IdentifyDependentVariables(strDependent2, YMin2, YMax2, mtxt_YMin2, mtxt_YMax2, mblnTimeUsed1, mintYIndex2, lblYMinGraph2, lblYMaxGraph2) Then Exit Sub
+        If Not IdentifyDependentVariables(strDependent, global_YMin1, global_YMax1, mtxt_YMin1, mtxt_YMax1, mblnTimeUsed1, mintYIndex1, lblYMinGraph1, lblYMaxGraph1) Then Exit Sub
+        If Not IdentifyDependentVariables(strDependent2, global_YMin2, global_YMax2, mtxt_YMin2, mtxt_YMax2, mblnTimeUsed1, mintYIndex2, lblYMinGraph2, lblYMaxGraph2) Then Exit Sub
 
         'turn OFF the function plotter:
         btnPlotFT.Enabled = False
@@ -152,8 +152,8 @@ Partial Public Class frmPlot2
         HideContextMenuFunction()
 
 
-        If Not IdentifyIndependentVariables(strIndependent, XMin1, XMax1, mtxt_XMin1, mtxt_XMax1, mblnTimeUsed1, mintXIndex1, lblXMinGraph1, lblXMaxGraph1) Then Exit Sub
-        If Not IdentifyIndependentVariables(strIndependent2, XMin2, XMax2, mtxt_XMin2, mtxt_XMax2, mblnTimeUsed1, mintXIndex2, lblXMinGraph2, lblXMaxGraph2) Then Exit Sub
+        If Not IdentifyIndependentVariables(strIndependent, global_XMin1, global_XMax1, mtxt_XMin1, mtxt_XMax1, mblnTimeUsed1, mintXIndex1, lblXMinGraph1, lblXMaxGraph1) Then Exit Sub
+        If Not IdentifyIndependentVariables(strIndependent2, global_XMin2, global_XMax2, mtxt_XMin2, mtxt_XMax2, mblnTimeUsed1, mintXIndex2, lblXMinGraph2, lblXMaxGraph2) Then Exit Sub
 
 
         'Added Nov 18, 2007.

@@ -96,11 +96,6 @@ Partial Public Class frmPlot4
     'automatic printing
     Private WithEvents PD As PrintDocument
 
-#Region "API declarations"
-    Private Declare Function BitBlt Lib "gdi32" (ByVal hDestDC As Integer, ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hSrcDC As Integer, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal dwRop As Integer) As Integer
-    Private Declare Function GetDC Lib "user32" (ByVal hwnd As Integer) As Integer
-    Private Declare Function ReleaseDC Lib "user32" (ByVal hwnd As Integer, ByVal hdc As Integer) As Integer
-#End Region
 
     Public Function CreateScreenshot(ByVal Capture As captureArea) As Bitmap
         'Select what part of the screen we want to capture

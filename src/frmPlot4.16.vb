@@ -73,22 +73,22 @@ Partial Public Class frmPlot4
                 ' Pushes the range before it is overwritten below, so the stack always holds the
                 ' pre-pan values. It must stay ahead of the text assignments.
                 AddToStack1(Xn0.Text, Xnmax.Text, Yn0.Text, Ynmax.Text)
-                ConvertWorldToPixels(CType(mstrXMouseCoordinate1, Double), CType(mstrYMouseCoordinate1, Double), X0, Y0, XMin1, XMax1, YMin1, YMax1)
+                ConvertWorldToPixels(CType(mstrXMouseCoordinate1, Double), CType(mstrYMouseCoordinate1, Double), X0, Y0, global_XMin1, global_XMax1, global_YMin1, global_YMax1)
 
             Case blnInPlot2
 
                 AddToStack2(Xn0.Text, Xnmax.Text, Yn0.Text, Ynmax.Text)
-                ConvertWorldToPixels(CType(mstrXMouseCoordinate2, Double), CType(mstrYMouseCoordinate2, Double), X0, Y0, XMin2, XMax2, YMin2, YMax2)
+                ConvertWorldToPixels(CType(mstrXMouseCoordinate2, Double), CType(mstrYMouseCoordinate2, Double), X0, Y0, global_XMin2, global_XMax2, global_YMin2, global_YMax2)
 
             Case blnInPlot3
 
                 AddToStack3(Xn0.Text, Xnmax.Text, Yn0.Text, Ynmax.Text)
-                ConvertWorldToPixels(CType(mstrXMouseCoordinate3, Double), CType(mstrYMouseCoordinate3, Double), X0, Y0, XMin3, XMax3, YMin3, YMax3)
+                ConvertWorldToPixels(CType(mstrXMouseCoordinate3, Double), CType(mstrYMouseCoordinate3, Double), X0, Y0, global_XMin3, global_XMax3, global_YMin3, global_YMax3)
 
             Case blnInPlot4
 
                 AddToStack4(Xn0.Text, Xnmax.Text, Yn0.Text, Ynmax.Text)
-                ConvertWorldToPixels(CType(mstrXMouseCoordinate4, Double), CType(mstrYMouseCoordinate4, Double), X0, Y0, XMin4, XMax4, YMin4, YMax4)
+                ConvertWorldToPixels(CType(mstrXMouseCoordinate4, Double), CType(mstrYMouseCoordinate4, Double), X0, Y0, global_XMin4, global_XMax4, global_YMin4, global_YMax4)
 
         End Select
 
@@ -412,17 +412,17 @@ Partial Public Class frmPlot4
         Dim str As String
 
         ' Axes along top
-        str = LabelGenerate.ConstructLabelString(XMin1, XMax1, cboIndependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_XMin1, global_XMax1, cboIndependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         ' A cboDecimals index of 0 means one decimal place. Every variable combo must have a
         ' selected item here.
         LabelGenerate.DrawTextLowerMiddle(G1, str, mintPlotWidth, mintPlotHeight)
-        str = LabelGenerate.ConstructLabelString(YMin1, YMax1, cboDependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_YMin1, global_YMax1, cboDependentVariable1.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLeftMiddleUp(G1, str, mintPlotHeight)
 
         ' Axes going up
-        str = LabelGenerate.ConstructLabelString(XMin2, XMax2, cboIndependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_XMin2, global_XMax2, cboIndependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLowerMiddle(G2, str, mintPlotWidth, mintPlotHeight)
-        str = LabelGenerate.ConstructLabelString(YMin2, YMax2, cboDependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_YMin2, global_YMax2, cboDependentVariable2.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         ' Only plot 2 can draw its Y label downward, depending on LabelGenerate.mblnUP.
         If LabelGenerate.mblnUP Then
             LabelGenerate.DrawTextLeftMiddleUp(G2, str, mintPlotHeight)
@@ -431,15 +431,15 @@ Partial Public Class frmPlot4
         End If
 
         ' Axes going down
-        str = LabelGenerate.ConstructLabelString(XMin3, XMax3, cboIndependentVariable3.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_XMin3, global_XMax3, cboIndependentVariable3.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLowerMiddle(G3, str, mintPlotWidth, mintPlotHeight)
-        str = LabelGenerate.ConstructLabelString(YMin3, YMax3, cboDependentVariable3.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_YMin3, global_YMax3, cboDependentVariable3.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLeftMiddleUp(G3, str, mintPlotHeight)
 
         ' Axes going down
-        str = LabelGenerate.ConstructLabelString(XMin4, XMax4, cboIndependentVariable4.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_XMin4, global_XMax4, cboIndependentVariable4.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLowerMiddle(G4, str, mintPlotWidth, mintPlotHeight)
-        str = LabelGenerate.ConstructLabelString(YMin4, YMax4, cboDependentVariable4.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
+        str = LabelGenerate.ConstructLabelString(global_YMin4, global_YMax4, cboDependentVariable4.SelectedItem.ToString, cboDecimals.SelectedIndex + 1)
         LabelGenerate.DrawTextLeftMiddleUp(G4, str, mintPlotHeight)
 
     End Sub

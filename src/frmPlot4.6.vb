@@ -8,8 +8,8 @@ Partial Public Class frmPlot4
         mfrm = Me
         WMin = False
 
-        HideButtons(frmSystems.mbtnPlot1, frmSystems.mbtnPlot2)
-        HideMenus(frmSystems.mmnu1, frmSystems.mmnu2)
+        HideControls.HideButtons(frmSystems.mbtnPlot1, frmSystems.mbtnPlot2)
+        HideControls.HideMenus(frmSystems.mmnu1, frmSystems.mmnu2)
         NameMenuItems()
         CloneContextMenu()
         frmSystems.mgrpNumericalOperations.Enabled = True

@@ -272,8 +272,8 @@ Partial Public Class frmPlot4
     Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnClose.Click
 
         ' frmSystems buttons, menus and numerical operations are restored before this form closes.
-        ShowButtons(frmSystems.mbtnPlot1, frmSystems.mbtnPlot2)
-        ShowMenus(frmSystems.mmnu1, frmSystems.mmnu2)
+        HideControls.ShowButtons(frmSystems.mbtnPlot1, frmSystems.mbtnPlot2)
+        HideControls.ShowMenus(frmSystems.mmnu1, frmSystems.mmnu2)
         frmSystems.OneODEChecked()
 
         frmSystems.mgrpNumericalOperations.Enabled = True 'So that numerical converges can be found upon exit
@@ -430,19 +430,19 @@ Partial Public Class frmPlot4
         '
         ' Error traps if x and y coordinates are not OK
         '
-        If Not (ValidNumber(Ltxt_XMin.Text, strxmin)) Then
+        If Not (frmSystems.ValidNumber(Ltxt_XMin.Text, strxmin)) Then
             ShowMessage("Invalid entry")
             Exit Sub
         End If
-        If Not (ValidNumber(Ltxt_XMax.Text, strxmax)) Then
+        If Not (frmSystems.ValidNumber(Ltxt_XMax.Text, strxmax)) Then
             ShowMessage("Invalid entry")
             Exit Sub
         End If
-        If Not (ValidNumber(Ltxt_YMin.Text, strymax)) Then
+        If Not (frmSystems.ValidNumber(Ltxt_YMin.Text, strymax)) Then
             ShowMessage("Invalid entry")
             Exit Sub
         End If
-        If Not (ValidNumber(Ltxt_YMax.Text, strymin)) Then
+        If Not (frmSystems.ValidNumber(Ltxt_YMax.Text, strymin)) Then
             ShowMessage("Invalid entry")
             Exit Sub
         End If
@@ -657,10 +657,10 @@ Partial Public Class frmPlot4
         '
         'Ignore if objects values are not numbers
         '
-        If Not (ValidNumber(txtTMax.Text, strTMax)) Then Exit Sub
-        If Not (ValidNumber(txtT1.Text, strT1)) Then Exit Sub
-        If Not (ValidNumber(txtTMin.Text, strTMin)) Then Exit Sub
-        If Not (ValidNumber(txtT0.Text, strT0)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtTMax.Text, strTMax)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtT1.Text, strT1)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtTMin.Text, strTMin)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtT0.Text, strT0)) Then Exit Sub
 
         ' When t1 is after t0, the t window becomes t0 to t1. Only plots with "t" on either axis
         ' are redrawn.
@@ -721,10 +721,10 @@ Partial Public Class frmPlot4
         '
         'Ignore if objects values are not numbers
         '
-        If Not (ValidNumber(txtTMax.Text, strTMax)) Then Exit Sub
-        If Not (ValidNumber(txtT1.Text, strT1)) Then Exit Sub
-        If Not (ValidNumber(txtTMin.Text, strTMin)) Then Exit Sub
-        If Not (ValidNumber(txtT0.Text, strT0)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtTMax.Text, strTMax)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtT1.Text, strT1)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtTMin.Text, strTMin)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtT0.Text, strT0)) Then Exit Sub
 
         txtT1.Text = txtTMax.Text
         txtT0.Text = txtTMin.Text
@@ -756,8 +756,8 @@ Partial Public Class frmPlot4
         ' This is called before the times are shifted and before any plot is continued.
         UpdateFinalValues()
 
-        If Not (ValidNumber(txtT0.Text, strt0)) Then Exit Sub
-        If Not (ValidNumber(txtT1.Text, strt1)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtT0.Text, strt0)) Then Exit Sub
+        If Not (frmSystems.ValidNumber(txtT1.Text, strt1)) Then Exit Sub
 
         tstart = CDbl(strt1)
         ' The next span has the same length as the last one, ending at t1 + (t1 - t0). For example

@@ -442,6 +442,52 @@ Partial Friend Class myMsgBox
       End If
    End Sub
 
+   ''' <summary>
+   ''' Captions, visibility and results of btn1 to btn3 for the set, with the click handlers that
+   ''' OnClosed removes again.
+   ''' </summary>
+   Private Sub CustomizeButtons(ByVal buttons As MessageBoxButtons)
+      Dim strCaptions() As String = Nothing
+      Dim results() As DialogResult = Nothing
+      Dim handlers() As EventHandler = Nothing
+      Select Case buttons
+         Case MessageBoxButtons.AbortRetryIgnore
+            strCaptions = New String() {"&Abort", "&Retry", "&Ignore"}
+            results = New DialogResult() {DialogResult.Abort, DialogResult.Retry, DialogResult.Ignore}
+            handlers = New EventHandler() {AddressOf AbortButton_Clicked, AddressOf RetryButton_Clicked, AddressOf IgnoreButton_Clicked}
+         Case MessageBoxButtons.OK
+            strCaptions = New String() {"OK"}
+            results = New DialogResult() {DialogResult.OK}
+            handlers = New EventHandler() {AddressOf OKButton_Clicked}
+         Case MessageBoxButtons.OKCancel
+            strCaptions = New String() {"OK", "Cancel"}
+            results = New DialogResult() {DialogResult.OK, DialogResult.Cancel}
+            handlers = New EventHandler() {AddressOf OKButton_Clicked, AddressOf CancelButton_Clicked}
+         Case MessageBoxButtons.RetryCancel
+            strCaptions = New String() {"&Retry", "Cancel"}
+            results = New DialogResult() {DialogResult.Retry, DialogResult.Cancel}
+            handlers = New EventHandler() {AddressOf RetryButton_Clicked, AddressOf CancelButton_Clicked}
+         Case MessageBoxButtons.YesNo
+            strCaptions = New String() {"&Yes", "&No"}
+            results = New DialogResult() {DialogResult.Yes, DialogResult.No}
+            handlers = New EventHandler() {AddressOf YesButton_Clicked, AddressOf NoButton_Clicked}
+         Case MessageBoxButtons.YesNoCancel
+            strCaptions = New String() {"&Yes", "&No", "Cancel"}
+            results = New DialogResult() {DialogResult.Yes, DialogResult.No, DialogResult.Cancel}
+            handlers = New EventHandler() {AddressOf YesButton_Clicked, AddressOf NoButton_Clicked, AddressOf CancelButton_Clicked}
+      End Select
+      Dim btns() As Button = {btn1, btn2, btn3}
+      For i As Integer = 0 To 2
+         btns(i).Visible = i < strCaptions.Length
+         If btns(i).Visible Then
+            btns(i).Text = strCaptions(i)
+            btns(i).DialogResult = results(i)
+            RemoveHandler btns(i).Click, handlers(i)
+            AddHandler btns(i).Click, handlers(i)
+         End If
+      Next i
+   End Sub
+
    Private Sub New()
       MyBase.New()
       InitializeComponent()
