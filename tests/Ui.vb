@@ -1,0 +1,101 @@
+Imports System.Collections.Concurrent
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs test code on one long-lived UI thread, answers the modal dialogs that the program opens
+''' (recording their text), and collects exceptions raised inside event handlers.
+''' </summary>
+Public Module Ui
+    Private ReadOnly mQueue As New BlockingCollection(Of Action)
+    Private mThread As Thread
+    Private mTimer As System.Windows.Forms.Timer
+
+    ''' <summary>Texts of the dialogs closed during the current Run.</summary>
+    Public Dialogs As New List(Of String)
+    ''' <summary>What a file dialog is given; Nothing cancels it.</summary>
+    Public FileName As String
+    ''' <summary>The result given to a message box.</summary>
+    Public Answer As DialogResult = DialogResult.OK
+    Public HandlerErrors As New List(Of Exception)
+
+    Public Sub Run(ByVal action As Action)
+        If mThread Is Nothing Then
+            mThread = New Thread(AddressOf RunLoop)
+            mThread.SetApartmentState(ApartmentState.STA)
+            mThread.IsBackground = True
+            mThread.Start()
+        End If
+        Dim err As Exception = Nothing
+        Dim done As New ManualResetEventSlim(False)
+        mQueue.Add(Sub()
+                       Try
+                           Dialogs.Clear()
+                           HandlerErrors.Clear()
+                           action()
+                           If HandlerErrors.Count > 0 Then Throw HandlerErrors(0)
+                       Catch ex As Exception
+                           err = ex
+                       Finally
+                           FileName = Nothing
+                           Answer = DialogResult.OK
+                           For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                               frm.Dispose()
+                           Next
+                           done.Set()
+                       End Try
+                   End Sub)
+        done.Wait()
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+
+    Private Sub RunLoop()
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        AddHandler Application.ThreadException, Sub(s, e) HandlerErrors.Add(e.Exception)
+        mTimer = New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler mTimer.Tick, AddressOf AnswerDialogs
+        mTimer.Start()
+        For Each action As Action In mQueue.GetConsumingEnumerable()
+            action()
+        Next
+    End Sub
+
+    ''' <summary>Lets the program's own timers and repaints run for a while.</summary>
+    Public Sub Pump(ByVal milliseconds As Integer)
+        Dim until As Date = Now.AddMilliseconds(milliseconds)
+        Do While Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+            If Not frm.Modal Then Continue For
+            Dim textField As FieldInfo = frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim openSave As Button = DirectCast(Find(frm, Function(c) TypeOf c Is Button AndAlso (c.Text = "&Open" Or c.Text = "&Save")), Button)
+            If textField IsNot Nothing Then
+                Dialogs.Add(CStr(textField.GetValue(frm)))
+                frm.DialogResult = Answer
+            ElseIf openSave IsNot Nothing AndAlso FileName IsNot Nothing Then
+                Dialogs.Add(frm.Text)
+                Find(frm, Function(c) c.GetType Is GetType(ComboBox) AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+                openSave.PerformClick()
+            Else
+                Dialogs.Add(frm.Text)
+                frm.DialogResult = DialogResult.Cancel
+            End If
+        Next
+    End Sub
+
+    Public Function Find(ByVal parent As Control, ByVal test As Func(Of Control, Boolean)) As Control
+        For Each c As Control In parent.Controls
+            If test(c) Then Return c
+            Dim inner As Control = Find(c, test)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+End Module
