@@ -65,23 +65,26 @@ Namespace SPB
                 Return mintValue
             End Get
             Set(ByVal Value As Integer)
+                Dim intOldWidth As Integer = BarWidth()
                 mintValue = Math.Max(mintMinimum, Math.Min(mintMaximum, Value))
-                Invalidate()
-                Update()
+                If BarWidth() <> intOldWidth Then Invalidate()
             End Set
         End Property
+
+        ' The filled part is in proportion to (Value - Minimum) / (Maximum - Minimum).
+        Private Function BarWidth() As Integer
+            If mintMaximum <= mintMinimum Then Return 0
+            Return CInt(ClientSize.Width * CDbl(mintValue - mintMinimum) / (mintMaximum - mintMinimum))
+        End Function
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim back As Color = BackColor
             If mStyle = ColorStyle.Solid Then back = BackColor1
             If mStyle = ColorStyle.White Then back = Color.White
             e.Graphics.Clear(back)
-            If mintMaximum > mintMinimum Then
-                Dim width As Integer = CInt(ClientSize.Width * CDbl(mintValue - mintMinimum) / (mintMaximum - mintMinimum))
-                Using brush As New SolidBrush(BarColor1)
-                    e.Graphics.FillRectangle(brush, 0, 0, width, ClientSize.Height)
-                End Using
-            End If
+            Using brush As New SolidBrush(BarColor1)
+                e.Graphics.FillRectangle(brush, 0, 0, BarWidth(), ClientSize.Height)
+            End Using
             ControlPaint.DrawBorder3D(e.Graphics, ClientRectangle, Border3DStyle.SunkenOuter)
         End Sub
     End Class

@@ -1,0 +1,49 @@
+''' <summary>
+''' Drives the main window as a user does: start it, type a system, press its buttons.
+''' </summary>
+Public Module Main
+    Public Function StartMain() As frmSystems
+        Dim frm As New frmSystems()
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ''' <summary>Types x' and y' with their initial values and t1, then presses Accept.</summary>
+    Public Function Accept(ByVal xDot As String, ByVal yDot As String, ByVal x0 As String, ByVal y0 As String, ByVal t1 As String) As frmSystems
+        Dim frm As frmSystems = StartMain()
+        frm.txtXDot.Text = xDot
+        frm.txtYDot.Text = yDot
+        frm.txtX.Text = x0
+        frm.txtY.Text = y0
+        frm.txtT1.Text = t1
+        frm.btnAccept.PerformClick()
+        Return frm
+    End Function
+
+    Public Function Click(ByVal frm As Control, ByVal text As String) As Control
+        Dim btn As Control = Ui.Find(frm, Function(c) TypeOf c Is Button AndAlso c.Text.Replace("&", "") = text)
+        DirectCast(btn, Button).PerformClick()
+        Application.DoEvents()
+        Return btn
+    End Function
+
+    ''' <summary>Pixels of the solution's blue in all picture boxes of the form.</summary>
+    Public Function BluePixels(ByVal frm As Control) As Integer
+        Dim count As Integer
+        For Each c As Control In frm.Controls
+            Dim pbo As PictureBox = TryCast(c, PictureBox)
+            If pbo IsNot Nothing AndAlso pbo.Image IsNot Nothing Then
+                Dim bmp As Bitmap = DirectCast(pbo.Image, Bitmap)
+                For x As Integer = 0 To bmp.Width - 1 Step 2
+                    For y As Integer = 0 To bmp.Height - 1
+                        Dim col As Color = bmp.GetPixel(x, y)
+                        If col.B > 180 And col.R < 80 And col.G < 80 Then count += 1
+                    Next
+                Next
+            End If
+            count += BluePixels(c)
+        Next
+        Return count
+    End Function
+End Module
