@@ -23,6 +23,12 @@ Public Module Main
 
     Public Function Click(ByVal frm As Control, ByVal text As String) As Control
         Dim btn As Control = Ui.Find(frm, Function(c) TypeOf c Is Button AndAlso c.Text.Replace("&", "") = text)
+        ' A button on a tab page is reached by choosing its tab first.
+        Dim page As Control = btn.Parent
+        Do Until page Is Nothing OrElse TypeOf page Is TabPage
+            page = page.Parent
+        Loop
+        If page IsNot Nothing Then DirectCast(page.Parent, TabControl).SelectedTab = DirectCast(page, TabPage)
         DirectCast(btn, Button).PerformClick()
         Application.DoEvents()
         Return btn

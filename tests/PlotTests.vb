@@ -16,3 +16,45 @@ Public Class PlotTests
                End Sub)
     End Sub
 End Class
+
+Public Class PlotCommandTests
+    <Fact>
+    Public Sub ZoomInThenUndoRestoresTheLimits()
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")
+                   Main.Click(frm, "Plot 1 Window")
+                   Dim plot As Form = frmPlot1.mfrm
+                   Main.Click(plot, "Plot")
+                   Dim xMax As Control = Ui.Find(plot, Function(c) c.Name = "txtXMax")
+                   Dim tMax As Control = Ui.Find(plot, Function(c) c.Name = "txtTMax")
+                   Main.Click(plot, "In")
+                   Assert.NotEqual("10", xMax.Text)
+                   Assert.NotEqual("10", tMax.Text)
+                   Main.Click(plot, "Undo")
+                   Assert.Equal("10", xMax.Text)
+                   Assert.Equal("10", tMax.Text)
+                   Assert.Empty(Ui.Dialogs)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FamilyOfSolutionsCannotBeClosedUntilItEnds()
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")
+                   Main.Click(frm, "Plot 1 Window")
+                   Dim plot As Form = frmPlot1.mfrm
+                   Dim closer As New Timer With {.Interval = 100}
+                   AddHandler closer.Tick, Sub()
+                                               closer.Stop()
+                                               plot.Close()
+                                           End Sub
+                   closer.Start()
+                   Main.Click(plot, "Vertical")
+                   Assert.False(plot.IsDisposed)
+                   Assert.True(plot.Visible)
+                   Assert.True(Main.BluePixels(plot) > 1000)
+                   plot.Close()
+                   Assert.True(plot.IsDisposed Or Not plot.Visible)
+               End Sub)
+    End Sub
+End Class

@@ -20,6 +20,8 @@ Public Module Ui
     ''' <summary>The result given to a message box.</summary>
     Public Answer As DialogResult = DialogResult.OK
     Public HandlerErrors As New List(Of Exception)
+    ''' <summary>The documents shown in print previews.</summary>
+    Public Previews As New List(Of System.Drawing.Printing.PrintDocument)
 
     Public Sub Run(ByVal action As Action)
         If mThread Is Nothing Then
@@ -33,6 +35,7 @@ Public Module Ui
         mQueue.Add(Sub()
                        Try
                            Dialogs.Clear()
+                           Previews.Clear()
                            HandlerErrors.Clear()
                            action()
                            If HandlerErrors.Count > 0 Then Throw HandlerErrors(0)
@@ -75,7 +78,7 @@ Public Module Ui
         For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             If Not frm.Modal Then Continue For
             Dim textField As FieldInfo = frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Dim openSave As Button = DirectCast(Find(frm, Function(c) TypeOf c Is Button AndAlso (c.Text = "&Open" Or c.Text = "&Save")), Button)
+            Dim openSave As Button = DirectCast(Find(frm, Function(c) TypeOf c Is Button AndAlso (c.Text = "Open" Or c.Text = "Save")), Button)
             If textField IsNot Nothing Then
                 Dialogs.Add(CStr(textField.GetValue(frm)))
                 frm.DialogResult = Answer
@@ -83,9 +86,15 @@ Public Module Ui
                 Dialogs.Add(frm.Text)
                 Find(frm, Function(c) c.GetType Is GetType(ComboBox) AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
                 openSave.PerformClick()
-            Else
-                Dialogs.Add(frm.Text)
+            ElseIf TypeOf frm Is PrintPreviewDialog Then
+                Dialogs.Add("Preview")
+                Previews.Add(DirectCast(frm, PrintPreviewDialog).Document)
                 frm.DialogResult = DialogResult.Cancel
+            Else
+                ' Another dialog gets the button that Answer names, or is cancelled.
+                Dialogs.Add(frm.Text)
+                Dim btn As Button = DirectCast(Find(frm, Function(c) TypeOf c Is Button AndAlso c.Text.Replace("&", "") = Answer.ToString), Button)
+                If btn IsNot Nothing Then btn.PerformClick() Else frm.DialogResult = DialogResult.Cancel
             End If
         Next
     End Sub

@@ -1,0 +1,64 @@
+Imports System.IO
+
+Public Class FileTests
+    Private Shared Function TempFile(ByVal extension As String) As String
+        Dim path As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "systems-test-" & Guid.NewGuid.ToString("N") & "." & extension)
+        Return path
+    End Function
+
+    <Fact>
+    Public Sub SavedSystemOpensAgainTheSame()
+        Dim path As String = TempFile("syw")
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-a*x", "1", "0.5", "7")
+                   frm.txtA.Focus()
+                   frm.txtA.Text = "2"
+                   frm.txtS.Focus()
+                   Ui.FileName = path
+                   frm.StartFileSave()
+                   Assert.True(File.Exists(path))
+                   Ui.Answer = DialogResult.Yes
+                   frm.btnNew.PerformClick()
+                   Assert.Equal("", frm.txtXDot.Text)
+                   frm.StartFileOpen()
+                   Assert.Equal("y", frm.txtXDot.Text)
+                   Assert.Equal("-a*x", frm.txtYDot.Text)
+                   Assert.Equal("1", frm.txtX.Text)
+                   Assert.Equal("0.5", frm.txtY.Text)
+                   Assert.Equal("7", frm.txtT1.Text)
+                   Assert.Equal("2", frm.txtA.Text)
+               End Sub)
+        File.Delete(path)
+    End Sub
+
+    <Theory>
+    <InlineData(1, "en1")>
+    <InlineData(2, "en2")>
+    <InlineData(4, "en4")>
+    Public Sub SavedEnvironmentReopensItsPlotWindow(ByVal window As Integer, ByVal extension As String)
+        Dim path As String = TempFile(extension)
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")
+                   Main.Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
+                   Dim plot As Form = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
+                   Ui.Find(plot, Function(c) c.Name = "txtXMax").Text = "5"
+                   DirectCast(Ui.Find(plot, Function(c) c.Name = "btnAcceptWindow"), Button).PerformClick()
+                   Ui.FileName = path
+                   DirectCast(Ui.Find(plot, Function(c) c.Name = "btnSaveEnvironment"), Button).PerformClick()
+                   Assert.True(File.Exists(path))
+                   plot.Close()
+                   Ui.Answer = DialogResult.Yes
+                   frm.btnNew.PerformClick()
+                   Ui.FileName = path
+                   frm.StartEnvFileOpen()
+                   plot = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
+                   Assert.True(plot.Visible)
+                   Assert.Equal("5", Ui.Find(plot, Function(c) c.Name = "txtXMax").Text)
+                   Assert.Equal("-x", frm.txtYDot.Text)
+                   Main.Click(plot, "Plot")
+                   Assert.True(Main.BluePixels(plot) > 100)
+                   Assert.Empty(Ui.Dialogs.FindAll(Function(d) Not d.Contains("Save") And Not d.Contains("Open") And Not d.Contains("delete")))
+               End Sub)
+        File.Delete(path)
+    End Sub
+End Class
