@@ -998,16 +998,15 @@ Partial Public Class frmSystems
         Select Case sText
 
             Case "Plot in &1 Window" & vbTab & "Ctrl+1"
-                ' For one window StartNumerics gets "Plot &1 Window", not the menu caption; the
-                ' other two get the caption itself.
+                ' StartNumerics gets the caption of the matching button, not the menu caption.
                 StartNumerics("Plot &1 Window")
 
 
             Case "Plot in &2 Windows" & vbTab & "Ctrl+2"
-                StartNumerics(sText)
+                StartNumerics("Plot &2 Windows")
 
             Case "Plot in &4 Windows" & vbTab & "Ctrl+4"
-                StartNumerics(sText)
+                StartNumerics("Plot &4 Windows")
 
             Case Else
                 MsgBox(sText)
@@ -1027,6 +1026,18 @@ Partial Public Class frmSystems
             mnuHideTooltips.Checked = True
             mblnHideHelp = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A file named on the command line is opened as File > Open or Open Environment opens it.
+    ''' </summary>
+    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        Select Case Path.GetExtension(glbFileName).ToLower
+            Case "." & mstrFileExtension
+                StartFileOpen(glbFileName)
+            Case "." & mstrFileExtensionEnv, "." & mstrFileExtensionEnv1, "." & mstrFileExtensionEnv2, "." & mstrFileExtensionEnv4
+                StartEnvFileOpen(glbFileName)
+        End Select
     End Sub
 
     Private Sub btnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAccept.Click

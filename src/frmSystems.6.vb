@@ -64,7 +64,7 @@ Partial Public Class frmSystems
         If mblnShowPlot4Button = False Then frmPlot4.mfrm.Close()
 
     End Sub
-    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
+    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click, mnuEditSystem.Click
         Edit()
     End Sub
 
@@ -428,7 +428,7 @@ Partial Public Class frmSystems
         ' If user tries to create second numeric window show  and exit
         ' else start opeartions
         Select Case strName
-            Case "N&umerics"
+            Case "N&umerical"
                 ' mblnShowNumericButton False means the numerics window is already open, so it is
                 ' restored and focused instead of a second one being made.
                 If mblnShowNumericButton = False Then
@@ -546,7 +546,7 @@ Partial Public Class frmSystems
         InitializePlot4()
 
     End Sub
-    Public Sub StartFileOpen()
+    Public Sub StartFileOpen(Optional ByVal strFileName As String = "")
 
         Dim strTextOpen As String
         Dim A As Short
@@ -564,7 +564,11 @@ Partial Public Class frmSystems
         End If
         ' A loaded system is left open for editing with Accept enabled, so the next numeric or
         ' plot request runs it through UpdateData first.
-        If Not objFile.FileOpenAndReadText Then Exit Sub
+        If strFileName <> "" Then
+            objFile.LoadFunction(strFileName)
+        ElseIf Not objFile.FileOpenAndReadText Then
+            Exit Sub
+        End If
 
         InitializeMenus()
         FillSystem()
@@ -576,7 +580,7 @@ Partial Public Class frmSystems
 
     End Sub
 
-    Public Sub StartEnvFileOpen()
+    Public Sub StartEnvFileOpen(Optional ByVal strFileName As String = "")
         Dim objFile As New FileOps(mstrFileExtensionEnv, mstrFileExtensionEnv1, mstrFileExtensionEnv2, mstrFileExtensionEnv4, mstrTITLE, OpenFileDialog1)
         Dim A As Short
         If AnyFunctionsExist() Then
@@ -590,7 +594,11 @@ Partial Public Class frmSystems
         End If
         ' An environment file is loaded with the equations locked and Accept disabled, and then
         ' opens the plot window chosen by mintWhichPlotWindow.
-        If Not objFile.FileOpenAndReadEnvText Then Exit Sub
+        If strFileName <> "" Then
+            objFile.LoadEnvFunction(strFileName)
+        ElseIf Not objFile.FileOpenAndReadEnvText Then
+            Exit Sub
+        End If
 
         InitializeMenus()
         FillSystem()
