@@ -1,6 +1,7 @@
 ''' <summary>
-''' Helpers shared by the main window and the plot windows: the number test of the integrators
-''' and the text of the system and environment files that FileOps reads back.
+''' Helpers shared by the main window and the plot windows: the number test of the integrators,
+''' the text of the system and environment files that FileOps reads back, web pages and print
+''' previews.
 ''' </summary>
 Public Module Common
 
@@ -59,5 +60,42 @@ Public Module Common
             objSystem.comment & vbCr & objSystem.stepsize & vbCr & objSystem.expressionselected & vbCr
         Return strOutput
     End Function
+
+    ''' <summary>
+    ''' Opens a web page in the browser. On Unix the address goes to xdg-open.
+    ''' </summary>
+    Public Sub OpenWebPage(ByVal url As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start(New ProcessStartInfo("xdg-open", url) With {.UseShellExecute = False})
+        Else
+            Process.Start(url)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows a print preview. Mono's preview only writes a line when its Print button is pressed,
+    ''' so on Unix that button prints the document.
+    ''' </summary>
+    Public Sub ShowPrintPreview(ByVal dlgPreview As PrintPreviewDialog)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            For Each ctl As Control In dlgPreview.Controls
+                If TypeOf ctl Is ToolBar Then
+                    RemoveHandler DirectCast(ctl, ToolBar).ButtonClick, AddressOf PreviewToolBar_ButtonClick
+                    AddHandler DirectCast(ctl, ToolBar).ButtonClick, AddressOf PreviewToolBar_ButtonClick
+                End If
+            Next
+        End If
+        dlgPreview.ShowDialog()
+    End Sub
+
+    Private Sub PreviewToolBar_ButtonClick(ByVal sender As Object, ByVal e As ToolBarButtonClickEventArgs)
+        ' The Print button is the first, tagged 0. The preview left its own controller on the
+        ' document, so the printer's is set back first.
+        If e.Button.Tag IsNot Nothing AndAlso e.Button.Tag.Equals(0) Then
+            Dim docPrint As Drawing.Printing.PrintDocument = DirectCast(DirectCast(sender, ToolBar).FindForm(), PrintPreviewDialog).Document
+            docPrint.PrintController = New Drawing.Printing.StandardPrintController
+            docPrint.Print()
+        End If
+    End Sub
 
 End Module

@@ -40,7 +40,7 @@ Public Class frmHeun
                 ' A fixed-width font keeps the padded columns aligned in the preview.
                 TextToPrint.Font = New Font("courier new", 10)
                 PrintPreviewDialog1.Document = TextToPrint
-                PrintPreviewDialog1.ShowDialog()
+                Common.ShowPrintPreview(PrintPreviewDialog1)
 
             End If
         Catch ex As Exception

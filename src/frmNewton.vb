@@ -53,7 +53,7 @@ Public Class frmNewton
                 ' A monospaced font is needed for the padded columns to align on the page.
                 to_print.Font = New Font("courier new", 10.0!)
                 PrintPreviewDialog1.Document = to_print
-                PrintPreviewDialog1.ShowDialog()
+                Common.ShowPrintPreview(PrintPreviewDialog1)
             End If
         Catch ex As Exception
 

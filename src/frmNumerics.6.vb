@@ -752,7 +752,7 @@ Partial Public Class frmNumerics
         If frmSystems.mmnuHelpWeb.Checked = False Then
             Help.ShowHelp(Me.btnHelp, frmSystems.mHelpDirectory + "systems.chm", "numerics.htm")
         Else
-            System.Diagnostics.Process.Start("http://help.example/systems/help/numerics.htm")
+            Common.OpenWebPage("http://help.example/systems/help/numerics.htm")
         End If
     End Sub
     Private Sub cboFontSize_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFontSize.SelectedIndexChanged

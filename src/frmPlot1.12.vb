@@ -339,7 +339,7 @@ Partial Public Class frmPlot1
         If frmSystems.mmnuHelpWeb.Checked = False Then
             Help.ShowHelp(btnHelp, frmSystems.mHelpDirectory & "systems.chm", "plot1.htm")
         Else
-            Process.Start("http://help.example/systems/help/plot1.htm")
+            Common.OpenWebPage("http://help.example/systems/help/plot1.htm")
         End If
     End Sub
 

@@ -633,21 +633,15 @@ Partial Public Class frmPlot1
         'create the graphics object from the bitmap 
         Dim gr As Graphics = Graphics.FromImage(bmp)
 
-        Dim desktop_dc As Integer = GetDC(0)
-        Dim graphic_dc As IntPtr = gr.GetHdc()
-
         'and transfer the image 
         If Capture = captureArea.Form Then
-            BitBlt(graphic_dc.ToInt32, 0, 0, bnds.Width, bnds.Height, desktop_dc, Left, Top, SRCCOPY)
+            gr.CopyFromScreen(Left, Top, 0, 0, bnds.Size)
         ElseIf Capture = captureArea.Screen Then
-            BitBlt(graphic_dc.ToInt32, 0, 0, bnds.Right, bnds.Bottom, desktop_dc, Screen.PrimaryScreen.Bounds.Left, Screen.PrimaryScreen.Bounds.Top, SRCCOPY)
+            gr.CopyFromScreen(Screen.PrimaryScreen.Bounds.Left, Screen.PrimaryScreen.Bounds.Top, 0, 0, New Size(bnds.Right, bnds.Bottom))
         Else
-            BitBlt(graphic_dc.ToInt32, 0, 0, bnds.Width, bnds.Height, desktop_dc, pnlPlot.Left, pnlPlot.Top, SRCCOPY)
+            gr.CopyFromScreen(pnlPlot.Left, pnlPlot.Top, 0, 0, bnds.Size)
         End If
-
-        'release the resources 
-        gr.ReleaseHdc(graphic_dc)
-        ReleaseDC(0, desktop_dc)
+        gr.Dispose()
 
         Return bmp
     End Function 'CreateScreenshot
@@ -701,7 +695,7 @@ Partial Public Class frmPlot1
         If p.ShowDialog() = DialogResult.OK Then
             Dim pp As PrintPreviewDialog = New PrintPreviewDialog
             pp.Document = PD
-            pp.ShowDialog()
+            Common.ShowPrintPreview(pp)
         End If
     End Sub 'PrintBMP
     Private Sub PD_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PD.PrintPage

@@ -185,31 +185,6 @@ Partial Public Class frmPlot1
     Public Shared global_number_of_steps As Integer
     'Declare a temporary bitmap to hold the BitBlt image
     Dim bmp As Bitmap
-    ''' <summary>
-    ''' BitBlt copies an nWidth by nHeight block from (xSrc, ySrc) in the source context to (x, y)
-    ''' in the destination, and dwRop selects how the pixels combine. It returns nonzero on success
-    ''' and zero on failure.
-    ''' </summary>
-    Private Declare Function BitBlt Lib "gdi32" (ByVal hDestDC As Integer,
-    ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer,
-    ByVal nHeight As Integer, ByVal hSrcDC As Integer,
-    ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal dwRop As Integer) As Integer
-    ''' <summary>
-    ''' Every device context obtained from GetDC must be returned with ReleaseDC, using the same
-    ''' window handle, on every path including errors. Passing a handle of zero to GetDC yields the
-    ''' context of the whole screen.
-    ''' </summary>
-    Private Declare Function GetDC Lib "user32" (ByVal hwnd As Integer) As Integer
-    ''' <summary>
-    ''' Returns 1 when the context was released and 0 when it was not.
-    ''' </summary>
-    Private Declare Function ReleaseDC Lib "user32" (ByVal hwnd As Integer, ByVal hdc As Integer) As Integer
-
-    ''' <summary>
-    ''' Source pixels overwrite the destination unchanged, so whatever was drawn there before is
-    ''' lost.
-    ''' </summary>
-    Const SRCCOPY = &HCC0020  ' we need BitBlt to COPY the source image
     Private components As System.ComponentModel.IContainer
 
 End Class

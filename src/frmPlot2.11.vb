@@ -43,7 +43,7 @@ Partial Public Class frmPlot2
         If frmSystems.mmnuHelpWeb.Checked = False Then
             Help.ShowHelp(btnHelp, frmSystems.mHelpDirectory & "systems.chm", "plot2.htm")
         Else
-            Process.Start("http://help.example/systems/help/plot2.htm")
+            Common.OpenWebPage("http://help.example/systems/help/plot2.htm")
         End If
     End Sub
 

@@ -149,8 +149,6 @@ Partial Public Class frmPlot2
         ' bitmap.
         Dim bmp As Bitmap
         Dim grGraph As Graphics
-        Dim hdcSrc As Integer
-        Dim hdcDest As System.IntPtr
         Dim CapArea As Rectangle
 
         'Retrieve area for screen capture
@@ -167,28 +165,16 @@ Partial Public Class frmPlot2
         bmp = New Bitmap(CapArea.Right, CapArea.Bottom)
 
         grGraph = Graphics.FromImage(bmp)
-        ' GetDC(0) returns the context for the whole screen. It must be released with ReleaseDC(0,
-        ' ...) once the copy is done.
-        hdcSrc = GetDC(0)
-        ' While the HDC from GetHdc is held, grGraph cannot draw. ReleaseHdc must come before the
-        ' bitmap is used.
-        hdcDest = grGraph.GetHdc
 
-        'Perform screen capture (from external dll)
+        'Perform screen capture
         If Capture = captureArea.Form Then
-            BitBlt(hdcDest.ToInt32, 0, 0, CapArea.Width, CapArea.Height, _
-            hdcSrc, Me.Left, Me.Top, SRCCOPY)
+            grGraph.CopyFromScreen(Me.Left, Me.Top, 0, 0, CapArea.Size)
         ElseIf Capture = captureArea.Screen Then
-            BitBlt(hdcDest.ToInt32, 0, 0, CapArea.Right, CapArea.Bottom, _
-            hdcSrc, Screen.PrimaryScreen.Bounds.Left, Screen.PrimaryScreen.Bounds.Top, SRCCOPY)
+            grGraph.CopyFromScreen(Screen.PrimaryScreen.Bounds.Left, Screen.PrimaryScreen.Bounds.Top, 0, 0, New Size(CapArea.Right, CapArea.Bottom))
         Else 'Canvas Object
-            BitBlt(hdcDest.ToInt32, 0, 0, CapArea.Width, CapArea.Height, _
-            hdcSrc, pnlMain.Left, pnlMain.Top, SRCCOPY)
+            grGraph.CopyFromScreen(pnlMain.Left, pnlMain.Top, 0, 0, CapArea.Size)
         End If
-        ' Both handles are released before returning. Skipping either one would leak a GDI handle
-        ' on every screenshot.
-        grGraph.ReleaseHdc(hdcDest)
-        ReleaseDC(0, hdcSrc)
+        grGraph.Dispose()
 
         CreateScreenshot = bmp
     End Function
@@ -266,7 +252,7 @@ Partial Public Class frmPlot2
             ' PD is declared WithEvents, so assigning a new PrintDocument to it moves the Handles
             ' PD.PrintPage binding to the new instance.
             preview_dlg.Document = PD
-            preview_dlg.ShowDialog()
+            Common.ShowPrintPreview(preview_dlg)
         End If
     End Sub
     Private Sub PD_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) _

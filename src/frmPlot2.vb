@@ -173,23 +173,6 @@ Partial Public Class frmPlot2
     Private components As System.ComponentModel.IContainer
 
     Dim bmp As Bitmap
-    ''' <summary>
-    ''' GDI raster-operation code passed as BitBlt's dwRop. It copies the source rectangle onto the
-    ''' destination unchanged.
-    ''' </summary>
-    Private Const SRCCOPY As Integer = &HCC0020
-
-    ''' <summary>
-    ''' Win32 BitBlt copies a block of pixels from the source DC to the destination DC and returns
-    ''' zero on failure.
-    ''' </summary>
-    Private Declare Function BitBlt Lib "gdi32" (ByVal hDestDC As Integer, ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hSrcDC As Integer, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal dwRop As Integer) As Integer
-    ''' <summary>
-    ''' Every device context taken with GetDC must be handed back with ReleaseDC for the same window
-    ''' handle. Otherwise the DC stays held.
-    ''' </summary>
-    Private Declare Function GetDC Lib "user32" (ByVal hwnd As Integer) As Integer
-    Private Declare Function ReleaseDC Lib "user32" (ByVal hwnd As Integer, ByVal hdc As Integer) As Integer
 
     ''' <summary>
     ''' For WithEvents fields, assigning a new object detaches any Handles-clause handlers from the

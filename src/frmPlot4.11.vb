@@ -114,25 +114,14 @@ Partial Public Class frmPlot4
         'Get the graphics from the image
         Dim grfxScreen As Graphics = Graphics.FromImage(Scrn)
 
-        'Get the screen DC
-        Dim screenDC As Int32 = GetDC(0)
-
-        'Get the image DC
-        Dim imageHDC As IntPtr = grfxScreen.GetHdc
-
-        'Copy the screen bitmap to the image bitmap
+        'Copy the screen to the image bitmap
         If Capture = captureArea.Form Then
-            BitBlt(imageHDC.ToInt32, 0, 0, ScreenSize.Width, ScreenSize.Height, screenDC, Left, Top, SRCCOPY)
+            grfxScreen.CopyFromScreen(Left, Top, 0, 0, ScreenSize.Size)
         ElseIf Capture = captureArea.Screen Then
-            BitBlt(imageHDC.ToInt32, 0, 0, ScreenSize.Right, ScreenSize.Bottom, screenDC, Screen.PrimaryScreen.Bounds.Left, Screen.PrimaryScreen.Bounds.Top, SRCCOPY)
-        Else : BitBlt(imageHDC.ToInt32, 0, 0, ScreenSize.Width, ScreenSize.Height, screenDC, pnlMain.Left, pnlMain.Top, SRCCOPY)
+            grfxScreen.CopyFromScreen(Screen.PrimaryScreen.Bounds.Left, Screen.PrimaryScreen.Bounds.Top, 0, 0, New Size(ScreenSize.Right, ScreenSize.Bottom))
+        Else : grfxScreen.CopyFromScreen(pnlMain.Left, pnlMain.Top, 0, 0, ScreenSize.Size)
         End If
-
-        'Release the HDC
-        grfxScreen.ReleaseHdc(imageHDC)
-        ' Every GetDC must be matched by ReleaseDC on the same window handle. The HDC from GetHdc
-        ' has to be released before grfxScreen is used again.
-        ReleaseDC(0, screenDC)
+        grfxScreen.Dispose()
 
         'Return the image
         Return Scrn
@@ -188,7 +177,7 @@ Partial Public Class frmPlot4
             Dim myPreviewDialog As New PrintPreviewDialog
 
             myPreviewDialog.Document = PD
-            myPreviewDialog.ShowDialog()
+            Common.ShowPrintPreview(myPreviewDialog)
         End If
 
     End Sub

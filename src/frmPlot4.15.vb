@@ -497,7 +497,7 @@ Partial Public Class frmPlot4
         If Not frmSystems.mmnuHelpWeb.Checked Then
             Help.ShowHelp(btnHelp, frmSystems.mHelpDirectory & "systems.chm", "plot4.htm")
         Else
-            System.Diagnostics.Process.Start("http://help.example/systems/help/plot4.htm")
+            Common.OpenWebPage("http://help.example/systems/help/plot4.htm")
         End If
     End Sub
 

@@ -6,18 +6,6 @@ Imports SPB
 
 Partial Public Class frmPlot4
     Inherits System.Windows.Forms.Form
-    'The following APIs are used for copying the screen to the clipboard
-    Private Declare Function BitBlt Lib "gdi32" (ByVal hDestDC As Integer, ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hSrcDC As Integer, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal dwRop As Integer) As Integer
-    ''' <summary>
-    ''' Every device context taken with GetDC must be given back through ReleaseDC with the same
-    ''' window handle once the copy is done.
-    ''' </summary>
-    Private Declare Function GetDC Lib "user32" (ByVal hwnd As Integer) As Integer
-    Private Declare Function ReleaseDC Lib "user32" (ByVal hwnd As Integer, ByVal hdc As Integer) As Integer
-    ''' <summary>
-    ''' Raster operation for BitBlt that copies the source rectangle to the destination unchanged.
-    ''' </summary>
-    Private Const SRCCOPY As Integer = &HCC0020
 
     'Create the bitmap to copy the screen to
     Dim bmp As Bitmap

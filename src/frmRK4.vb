@@ -50,7 +50,7 @@ Partial Public Class frmRK4
                 objTextPrint.Font = objPrintFont
 
                 PrintPreviewDialog1.Document = objTextPrint
-                PrintPreviewDialog1.ShowDialog()
+                Common.ShowPrintPreview(PrintPreviewDialog1)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

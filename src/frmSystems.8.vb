@@ -548,14 +548,14 @@ Partial Public Class frmSystems
             ' separator.
             Help.ShowHelp(Me.btnHelp, mHelpDirectory & "systems.chm", "main.htm")
         Else
-            System.Diagnostics.Process.Start("http://odehelp.example/help/toc.htm")
+            Common.OpenWebPage("http://odehelp.example/help/toc.htm")
         End If
     End Sub
     Private Sub mnuCredits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCredits.Click
         If Not mnuHelpWeb.Checked Then
             Help.ShowHelp(Me.btnHelp, mHelpDirectory & "systems.chm", "credits.htm")
         Else
-            System.Diagnostics.Process.Start("http://odehelp.example/help/credits.htm")
+            Common.OpenWebPage("http://odehelp.example/help/credits.htm")
         End If
     End Sub
     Private Sub frmSystems_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
@@ -585,7 +585,7 @@ Partial Public Class frmSystems
     Private Sub mnuWebpage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWebpage.Click
         ' The menu item is made visible only after mstrWebpage has been set from a line that
         ' passed CheckURL.
-        System.Diagnostics.Process.Start(mstrWebpage)
+        Common.OpenWebPage(mstrWebpage)
     End Sub
     Private Sub CheckWebPageFileExists()
         ' Reuses NO_PARAMETERS (20) as the length limit for the menu label. A 25-character label

@@ -39,16 +39,19 @@ Public Module Main
         Dim count As Integer
         For Each c As Control In frm.Controls
             Dim pbo As PictureBox = TryCast(c, PictureBox)
-            If pbo IsNot Nothing AndAlso pbo.Image IsNot Nothing Then
-                Dim bmp As Bitmap = DirectCast(pbo.Image, Bitmap)
-                For x As Integer = 0 To bmp.Width - 1 Step 2
-                    For y As Integer = 0 To bmp.Height - 1
-                        Dim col As Color = bmp.GetPixel(x, y)
-                        If col.B > 180 And col.R < 80 And col.G < 80 Then count += 1
-                    Next
-                Next
-            End If
+            If pbo IsNot Nothing AndAlso pbo.Image IsNot Nothing Then count += BluePixels(DirectCast(pbo.Image, Bitmap))
             count += BluePixels(c)
+        Next
+        Return count
+    End Function
+
+    Public Function BluePixels(ByVal bmp As Bitmap) As Integer
+        Dim count As Integer
+        For x As Integer = 0 To bmp.Width - 1 Step 2
+            For y As Integer = 0 To bmp.Height - 1
+                Dim col As Color = bmp.GetPixel(x, y)
+                If col.B > 180 And col.R < 80 And col.G < 80 Then count += 1
+            Next
         Next
         Return count
     End Function

@@ -20,6 +20,8 @@ Public Module Ui
     ''' <summary>The result given to a message box.</summary>
     Public Answer As DialogResult = DialogResult.OK
     Public HandlerErrors As New List(Of Exception)
+    ''' <summary>Answers the program's own dialogs when set.</summary>
+    Public OnDialog As Action(Of Form)
     ''' <summary>The documents shown in print previews.</summary>
     Public Previews As New List(Of System.Drawing.Printing.PrintDocument)
 
@@ -43,6 +45,7 @@ Public Module Ui
                            err = ex
                        Finally
                            FileName = Nothing
+                           OnDialog = Nothing
                            Answer = DialogResult.OK
                            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
                                frm.Dispose()
@@ -86,6 +89,9 @@ Public Module Ui
                 Dialogs.Add(frm.Text)
                 Find(frm, Function(c) c.GetType Is GetType(ComboBox) AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
                 openSave.PerformClick()
+            ElseIf OnDialog IsNot Nothing AndAlso frm.GetType.Assembly Is GetType(frmSystems).Assembly Then
+                Dialogs.Add(frm.Text)
+                OnDialog(frm)
             ElseIf TypeOf frm Is PrintPreviewDialog Then
                 Dialogs.Add("Preview")
                 Previews.Add(DirectCast(frm, PrintPreviewDialog).Document)

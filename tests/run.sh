@@ -3,6 +3,7 @@
 # and prints "N passed, N failed" from the xunit results file.
 set -e
 cd "$(dirname "$0")/.."
+root=$PWD
 dotnet build tests/Systems.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly
 out=tests/bin/Release/net48
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
@@ -12,7 +13,7 @@ xvfb=$!
 trap 'kill $xvfb 2>/dev/null; rm -f "$displayfile"' EXIT
 for i in $(seq 50); do [ -s "$displayfile" ] && break; sleep 0.1; done
 rm -f "$out/results.xml"
-(cd "$out" && DISPLAY=":$(cat "$displayfile")" MONO_IOMAP=all mono "$runner" Systems.Tests.dll -parallel none -noappdomain -xml results.xml "$@") || true
+(cd "$out" && PATH="$root/stubs:$PATH" DISPLAY=":$(cat "$displayfile")" MONO_IOMAP=all mono "$runner" Systems.Tests.dll -parallel none -noappdomain -xml results.xml "$@") || true
 python3 - "$out/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:
