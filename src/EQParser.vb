@@ -1715,28 +1715,6 @@ Public Class EQParser
 
         valueOps(valueOpCount) = CDbl(valuestring)
 
-        'Perform negation operations first
-        If negativeon Then
-            ' Worked example for "2*-3": values [2, 0, 3] with ops ['*', 'm'] becomes [2, -3] with
-            ' ['*'] after this pass, and the multiply pass gives -6.
-            For ptr As Integer = 0 To (numElemInOp - 1)
-                If operationChars(ptr) = "m" Then
-                    'If the next one is another negation of the same stream disregard it and move on
-                    valueOps(ptr + 1) = -(valueOps(ptr + 1))
-                    'loop to move all the values one to the left
-                    For ptrRealign As Integer = ptr To (numElemInOp - 1)
-                        operationChars(ptrRealign) = operationChars(ptrRealign + 1)
-                        operationLoc(ptrRealign) = operationLoc(ptrRealign + 1)
-                        valueOps(ptrRealign) = valueOps(ptrRealign + 1)
-                    Next
-                    'also need to make one value less
-                    numElemInOp -= 1
-                    ptr += 1
-                End If
-            Next
-        End If
-
-        'Seems like the assignment of function and negative parameters is next.
         'Perform function assignment first.
         If funcCountIn <> 0 Then
             For ptr As Integer = 0 To (numElemInOp - 1)
@@ -1775,6 +1753,26 @@ Public Class EQParser
                     Next
                     ' After the shift the next operator sits at this same index, so it is checked
                     ' again.
+                    ptr -= 1
+                End If
+            Next
+        End If
+
+        'Perform negation operations next, on the values that the functions left
+        If negativeon Then
+            ' Worked example for "2*-3": values [2, 0, 3] with ops ['*', 'm'] becomes [2, -3] with
+            ' ['*'] after this pass, and the multiply pass gives -6.
+            For ptr As Integer = 0 To (numElemInOp - 1)
+                If operationChars(ptr) = "m" Then
+                    valueOps(ptr + 1) = -(valueOps(ptr + 1))
+                    'loop to move all the values one to the left
+                    For ptrRealign As Integer = ptr To (numElemInOp - 1)
+                        operationChars(ptrRealign) = operationChars(ptrRealign + 1)
+                        operationLoc(ptrRealign) = operationLoc(ptrRealign + 1)
+                        valueOps(ptrRealign) = valueOps(ptrRealign + 1)
+                    Next
+                    'also need to make one value less
+                    numElemInOp -= 1
                     ptr -= 1
                 End If
             Next
