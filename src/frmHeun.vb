@@ -233,14 +233,13 @@ Public Class frmHeun
         ' PURPOSE
         ' Updates the numbers in the boxes of the selected variables
         ' so that they equal the values at the last calculated time,
-        ' taken from the last row of the table.
+        ' taken from the last step of the table.
         '
         Dim intLastStep As Integer
         Dim strFinalTime As String
         Dim i As Integer
-        ' The last step's index comes from the row count, which assumes one list view row per
-        ' step, starting at step 0.
-        intLastStep = lvwTable.Items.Count - 1
+        ' The last step of the global tables, whatever the frequency of the rows shown.
+        intLastStep = frmNumerics.mtable_global_number_of_steps
         For i = 0 To 5
             If frmSystems.mSystem.selected(i) Then
                 ' Uses 15 decimals rather than the chosen display precision, so the

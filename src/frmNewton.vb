@@ -235,9 +235,8 @@ Public Class frmNewton
         Dim FN As FormatNumbers
         Dim strX As String
         Dim intStepCount As Integer
-        ' The last row index is taken from the list view, so its row count must match the steps in
-        ' the global tables.
-        intStepCount = Me.lvwTable.Items.Count - 1
+        ' The last step of the global tables, whatever the frequency of the rows shown.
+        intStepCount = frmNumerics.mtable_global_number_of_steps
         For j = 0 To 5
             If frmSystems.mSystem.selected(j) Then
                 ' Fifteen decimals are used so the carried-over value keeps full precision,

@@ -251,6 +251,7 @@ Partial Public Class frmNumerics
 
         If Not frmSystems.ValidNumber(frmSystems.mSystem.stepsize, mstringValue) Then Exit Sub
         stepsize = CDbl(mstringValue)
+        Dim dblBaseStep As Double = stepsize
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_start, mstringValue) Then Exit Sub
         t0 = CDbl(mstringValue)
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_end, mstringValue) Then Exit Sub
@@ -270,7 +271,7 @@ Partial Public Class frmNumerics
 
             ' Pass l uses the base step divided by 2^l. For example, 0.1 becomes 0.05, 0.025 and
             ' 0.0125 for l = 1 to 3.
-            stepsize = CDbl(frmSystems.mSystem.stepsize) / (2 ^ l)
+            stepsize = dblBaseStep / (2 ^ l)
             ' A step below 0.00001 ends all remaining passes. mcompare_global_intWhichStep is
             ' wound back so it names the last pass that completed.
             If stepsize < CDbl("0.00001") Then
@@ -400,6 +401,7 @@ Partial Public Class frmNumerics
         SetSomeEquations()
         If Not frmSystems.ValidNumber(frmSystems.mSystem.stepsize, mstringValue) Then Exit Sub
         stepsize = CDbl(mstringValue)
+        Dim dblBaseStep As Double = stepsize
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_start, mstringValue) Then Exit Sub
         t0 = CDbl(mstringValue)
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_end, mstringValue) Then Exit Sub
@@ -412,7 +414,7 @@ Partial Public Class frmNumerics
 
         For l = 0 To 0
 
-            stepsize = CDbl(frmSystems.mSystem.stepsize) / (2 ^ l)
+            stepsize = dblBaseStep / (2 ^ l)
             If stepsize < CDbl("0.00001") Then
                 mresult_global_intWhichStep -= 1
                 Exit Sub
@@ -540,6 +542,7 @@ Partial Public Class frmNumerics
 
         If Not frmSystems.ValidNumber(frmSystems.mSystem.stepsize, mstringValue) Then Exit Sub
         stepsize = CDbl(mstringValue)
+        Dim dblBaseStep As Double = stepsize
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_start, mstringValue) Then Exit Sub
         t0 = CDbl(mstringValue)
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_end, mstringValue) Then Exit Sub
@@ -554,7 +557,7 @@ Partial Public Class frmNumerics
 
             mcompare_global_intWhichStep = l
 
-            stepsize = CDbl(frmSystems.mSystem.stepsize) / (2 ^ l)
+            stepsize = dblBaseStep / (2 ^ l)
             If stepsize < CDbl("0.00001") Then
                 mcompare_global_intWhichStep -= 1
                 Exit Sub
@@ -701,6 +704,7 @@ Partial Public Class frmNumerics
 
         If Not frmSystems.ValidNumber(frmSystems.mSystem.stepsize, mstringValue) Then Exit Sub
         stepsize = CDbl(mstringValue)
+        Dim dblBaseStep As Double = stepsize
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_start, mstringValue) Then Exit Sub
         t0 = CDbl(mstringValue)
         If Not frmSystems.ValidNumber(frmSystems.mSystem.t_end, mstringValue) Then Exit Sub
@@ -713,7 +717,7 @@ Partial Public Class frmNumerics
 
         For l = 0 To 0
 
-            stepsize = CDbl(frmSystems.mSystem.stepsize) / (2 ^ l)
+            stepsize = dblBaseStep / (2 ^ l)
             ' A step below 0.00001 ends the run before any result is stored.
             If stepsize < CDbl("0.00001") Then Exit Sub
             n = CLng((tfinal - t0) / stepsize + 0.5)

@@ -51,7 +51,7 @@ Partial Public Class frmNumerics
             mcompare_global_intWhichStep = i
             ' Each pass halves the step again. For example, a base step of 0.1 gives 0.1, 0.05,
             ' 0.025, 0.0125 for passes 0 to 3.
-            stepsize = CDbl(frmSystems.mSystem.stepsize) / (2 ^ (i)) '***
+            stepsize = CDbl(strStepSize) / (2 ^ (i)) '***
             ' Passes stop once the step falls below 1e-5. With a base step of 0.1, pass 13 gives
             ' about 1.22e-5 and still runs, while pass 14 gives about 6.1e-6 and exits.
             If stepsize < CDbl("0.00001") Then       ' check step size
@@ -283,7 +283,7 @@ MarkEndValue:
         ReDim frmNumerics.mresult_global_end_values(6, 1)
         ReDim frmNumerics.mresult_global_comparison_times(1)
         For i = 0 To 0
-            stepsize = CDbl(frmSystems.mSystem.stepsize) / (2 ^ (i))
+            stepsize = CDbl(strStepSize) / (2 ^ (i))
             If stepsize < CDbl("0.00001") Then       ' check step size
                 mresult_global_intWhichStep = mresult_global_intWhichStep - 1
                 Exit Sub

@@ -162,7 +162,9 @@ Partial Public Class frmNumerics
         myLVLine.Text = ""
         ' The step size for row intStep is the base step divided by 2^intStep. For example, 0.1 at
         ' intStep 3 gives 0.1 / 8 = 0.0125.
-        Dim format_t As New FormatNumbers(CDbl(frmSystems.mSystem.stepsize) / Math.Pow(2, intStep), CType(cboDecimals.SelectedItem, Integer))
+        Dim strStepSize As String = ""
+        frmSystems.ValidNumber(frmSystems.mSystem.stepsize, strStepSize)
+        Dim format_t As New FormatNumbers(CDbl(strStepSize) / Math.Pow(2, intStep), CType(cboDecimals.SelectedItem, Integer))
         Dim str1 As String = format_t.NumberToString
         myLVLine.SubItems.Add(str1)
 

@@ -251,8 +251,8 @@ Partial Public Class frmRK4
         Dim objDigits As FormatNumbers
         Dim intFinal As Integer
 
-        ' The last list-view row is used as the final step index, so 11 rows give index 10.
-        intFinal = lvwTable.Items.Count - 1
+        ' The last step of the global tables, whatever the frequency of the rows shown.
+        intFinal = frmNumerics.mtable_global_number_of_steps
 
         For i = 0 To 5
             If frmSystems.mSystem.selected(i) = True Then

@@ -119,6 +119,7 @@ Partial Public Class frmSystems
         End If
         If Not StepSizeHasValue(mtxtS) Then Return False
         If Not EquationsConsistent() Then Return False
+        If Not ParametersHaveValues() Then Return False
         If Not CheckAllConstants() Then Return False
         ' update everything
         SelectODEs()

@@ -33,4 +33,51 @@ Public Class NumericsTests
                    Assert.True(dark > 1000, dark.ToString)
                End Sub)
     End Sub
+
+    <Theory>
+    <InlineData("Euler", 0.5707904499, -0.88250801)>
+    <InlineData("Heun", 0.538970697569, -0.84247291665)>
+    <InlineData("RK4", 0.540302967117, -0.8414704778)>
+    Public Sub T1ToT0StartsTheNextTableFromTheT1Values(ByVal method As String, ByVal x1 As Double, ByVal y1 As Double)
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "1")
+                   frm.txtS.Text = "0.1"
+                   Main.Click(frm, "Numerical")
+                   Dim numerics As frmNumerics = DirectCast(frmNumerics.mfrm, frmNumerics)
+                   numerics.cboFrequency.SelectedItem = "5"
+                   Compute(frm, If(method = "Euler", numerics.rbtEuler, If(method = "Heun", numerics.rbtHeun, numerics.rbtRK4)), numerics.rbtTableOfValues)
+                   Dim table As Form = If(method = "Euler", CType(frmNumerics.F1, Form), If(method = "Heun", CType(frmNumerics.F2, Form), frmNumerics.F3))
+                   Main.Click(table, "t1 to t0")
+                   Assert.Equal(x1, CDbl(frm.txtX.Text), 6)
+                   Assert.Equal(y1, CDbl(frm.txtY.Text), 6)
+                   Assert.Equal("1", frm.txtT0.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StepTypedAsAnExpressionWorksInResultAndComparison()
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "1")
+                   frm.txtS.Text = "1/8"
+                   Main.Click(frm, "Numerical")
+                   Dim numerics As frmNumerics = Compute(frm, DirectCast(frmNumerics.mfrm, frmNumerics).rbtEuler, DirectCast(frmNumerics.mfrm, frmNumerics).rbtResult)
+                   Dim row As ListViewItem = numerics.lvwResult.Items(0)
+                   Assert.Equal("0.579483", row.SubItems(2).Text)
+                   Assert.Equal("-0.892330", row.SubItems(3).Text)
+                   Compute(frm, numerics.rbtEuler, numerics.rbtComparison)
+                   Assert.True(numerics.lvwComparison.Items.Count >= 2)
+                   Assert.Equal("0.125000", numerics.lvwComparison.Items(0).SubItems(1).Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BlankParameterThatAnEquationUsesIsRefused()
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("a*y", "-x", "1", "0", "1")
+                   frm.txtA.Text = ""
+                   frm.mnuNumerical.PerformClick()
+                   Assert.Contains("Please give the parameter 'a' a value.", Ui.Dialogs)
+                   Assert.True(frmNumerics.mfrm Is Nothing OrElse Not frmNumerics.mfrm.Visible)
+               End Sub)
+    End Sub
 End Class
