@@ -1020,11 +1020,9 @@ Partial Public Class frmSystems
         If mnuHideTooltips.Checked Then
             ShowTooltips()
             mnuHideTooltips.Checked = False
-            mblnHideHelp = True
         Else
             HideTooltips()
             mnuHideTooltips.Checked = True
-            mblnHideHelp = False
         End If
     End Sub
 

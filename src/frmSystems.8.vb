@@ -390,8 +390,8 @@ Partial Public Class frmSystems
         Dim intWidthOfInitValueControls As Integer = 5
         Dim txtSender As TextBox
         Dim strName As String
-        ' The tooltips below are set only when mblnHideHelp is True.
-        If Not mblnHideHelp Then Exit Sub
+        ' The tooltips below are set only while Hide Tooltips is unticked.
+        If mnuHideTooltips.Checked Then Exit Sub
         txtSender = CType(sender, TextBox)
         strName = txtSender.Name
         Select Case strName

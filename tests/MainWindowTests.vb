@@ -75,3 +75,41 @@ Public Class MainWindowTests
         End Try
     End Sub
 End Class
+
+Public Class HelpAndTooltipTests
+    Private Shared Function TooltipOnEntering(ByVal frm As frmSystems) As String
+        GetType(Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtXDot, {EventArgs.Empty})
+        Return frm.ToolTip1.GetToolTip(frm.txtXDot)
+    End Function
+
+    Private Shared Function NumericsHelpEnabled(ByVal frm As frmSystems) As Boolean
+        Main.Click(frm, "Numerical")
+        Dim enabled As Boolean = DirectCast(frmNumerics.mfrm, frmNumerics).btnHelp.Enabled
+        frmNumerics.mfrm.Close()
+        Return enabled
+    End Function
+
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub HelpFollowsTheHelpFileAndTooltipsFollowTheMenu(ByVal helpFile As Boolean)
+        If helpFile Then IO.File.WriteAllText("systems.chm", "")
+        Try
+            ' A new process starts with the flag False; Load sets it when the file is missing.
+            frmSystems.mblnHideHelp = False
+            Ui.Run(Sub()
+                       Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "1")
+                       Assert.Equal("The expression for x'", TooltipOnEntering(frm))
+                       Assert.Equal(helpFile, NumericsHelpEnabled(frm))
+                       frm.mnuHideTooltips.PerformClick()
+                       Assert.Equal("", TooltipOnEntering(frm))
+                       Assert.Equal(helpFile, NumericsHelpEnabled(frm))
+                       frm.mnuHideTooltips.PerformClick()
+                       Assert.Equal("The expression for x'", TooltipOnEntering(frm))
+                       Assert.Equal(helpFile, NumericsHelpEnabled(frm))
+                   End Sub)
+        Finally
+            IO.File.Delete("systems.chm")
+        End Try
+    End Sub
+End Class
