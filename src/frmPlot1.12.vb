@@ -555,13 +555,10 @@ Partial Public Class frmPlot1
         dblyDiff = (CDbl(strMaxY) + CDbl(strMinY)) / 2
         dblxDiff = (CDbl(strMaxX) + CDbl(strMinX)) / 2
 
-        ' Combo index 0 means one decimal place.
-        intDecimalPlaces = Me.cboDecimals.SelectedIndex + 1
-
-        mtxt_XMin.Text = FormatNumber((CDbl(strMinX) + sngXScreenCoordinate - dblxDiff).ToString, intDecimalPlaces)
-        mtxt_XMax.Text = FormatNumber((CDbl(strMaxX) + sngXScreenCoordinate - dblxDiff).ToString, intDecimalPlaces)
-        mtxt_YMin.Text = FormatNumber((CDbl(strMinY) + sngYScreenCoordinate - dblyDiff).ToString, intDecimalPlaces)
-        mtxt_YMax.Text = FormatNumber((CDbl(strMaxY) + sngYScreenCoordinate - dblyDiff).ToString, intDecimalPlaces)
+        mtxt_XMin.Text = FormatNumber((CDbl(strMinX) + sngXScreenCoordinate - dblxDiff).ToString, intDecimalPlaces, , , TriState.False)
+        mtxt_XMax.Text = FormatNumber((CDbl(strMaxX) + sngXScreenCoordinate - dblxDiff).ToString, intDecimalPlaces, , , TriState.False)
+        mtxt_YMin.Text = FormatNumber((CDbl(strMinY) + sngYScreenCoordinate - dblyDiff).ToString, intDecimalPlaces, , , TriState.False)
+        mtxt_YMax.Text = FormatNumber((CDbl(strMaxY) + sngYScreenCoordinate - dblyDiff).ToString, intDecimalPlaces, , , TriState.False)
 
 
         mtxt_XMin.Text = StripTrailingZeros(mtxt_XMin.Text)

@@ -348,10 +348,10 @@ Partial Public Class frmPlot1
         strNewMaxY = (dblMidY + (dblHalfHeightYCurrent * dblYZoomChange)).ToString
         ' FormatNumber rounds to 8 decimals and StripTrailingZeros then trims the padding, so 2.5
         ' shows as 2.50000000 and then 2.5.
-        mtxt_XMin.Text = (CStr(FormatNumber(strNewMinX, intDecimalsMin, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)))
-        mtxt_XMax.Text = (CStr(FormatNumber(strNewMaxX, intDecimalsMax, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)))
-        mtxt_YMin.Text = (CStr(FormatNumber(strNewMinY, intDecimals, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)))
-        mtxt_YMax.Text = (CStr(FormatNumber(strNewMaxY, intDecimals, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)))
+        mtxt_XMin.Text = (CStr(FormatNumber(strNewMinX, intDecimalsMin, TriState.UseDefault, TriState.UseDefault, TriState.False)))
+        mtxt_XMax.Text = (CStr(FormatNumber(strNewMaxX, intDecimalsMax, TriState.UseDefault, TriState.UseDefault, TriState.False)))
+        mtxt_YMin.Text = (CStr(FormatNumber(strNewMinY, intDecimals, TriState.UseDefault, TriState.UseDefault, TriState.False)))
+        mtxt_YMax.Text = (CStr(FormatNumber(strNewMaxY, intDecimals, TriState.UseDefault, TriState.UseDefault, TriState.False)))
         mtxt_XMin.Text = StripTrailingZeros(mtxt_XMin.Text)
         mtxt_XMax.Text = StripTrailingZeros(mtxt_XMax.Text)
         mtxt_YMin.Text = StripTrailingZeros(mtxt_YMin.Text)

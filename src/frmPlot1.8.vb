@@ -439,10 +439,12 @@ Partial Public Class frmPlot1
         If Not frmSystems.ValidNumber(txtXMin.Text, strMin) Then
             TabControl1.SelectedIndex = 3
             txtXMin.Focus()
+            Return False
         End If
         If Not frmSystems.ValidNumber(txtXmax.Text, strMax) Then
             TabControl1.SelectedIndex = 3
             txtXmax.Focus()
+            Return False
         End If
 
         'Make sure they are different

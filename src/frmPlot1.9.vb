@@ -587,16 +587,16 @@ Partial Public Class frmPlot1
             ' new centre and the width and height stay the same. For example, the click above
             ' moves x to -5..15 and y to -2.5..7.5.
             mtxt_XMin.Text = _
-                FormatNumber((CDbl(topOld) + uleftright - t).ToString, decimals)
+                FormatNumber((CDbl(topOld) + uleftright - t).ToString, decimals, , , TriState.False)
 
             mtxt_XMax.Text = _
-                FormatNumber((CDbl(topNew) + uleftright - t).ToString, decimals)
+                FormatNumber((CDbl(topNew) + uleftright - t).ToString, decimals, , , TriState.False)
 
             mtxt_YMin.Text = _
-                FormatNumber((CDbl(bottomOld) + utopbelow - w).ToString, decimals)
+                FormatNumber((CDbl(bottomOld) + utopbelow - w).ToString, decimals, , , TriState.False)
 
             mtxt_YMax.Text = _
-                FormatNumber((CDbl(bottomNew) + utopbelow - w).ToString, decimals)
+                FormatNumber((CDbl(bottomNew) + utopbelow - w).ToString, decimals, , , TriState.False)
 
             mtxt_XMin.Text = StripTrailingZeros(mtxt_XMin.Text)
             mtxt_XMax.Text = StripTrailingZeros(mtxt_XMax.Text)

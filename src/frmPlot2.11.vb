@@ -339,14 +339,14 @@ Partial Public Class frmPlot2
         dblAverageX = (CDbl(strXMaxOld) + CDbl(strXMinOld)) * 0.5
 
         'Set the left and right X value
-        mtxtXMin.Text = FormatNumber((CDbl(strXMinOld) + sngXNew - dblAverageX).ToString, intDecimals)
+        mtxtXMin.Text = FormatNumber((CDbl(strXMinOld) + sngXNew - dblAverageX).ToString, intDecimals, , , TriState.False)
         ' Each bound moves by the distance from the old centre to the clicked point, so the width
         ' stays the same. For the example above, X becomes -5 to 15, centred on 5.
-        mtxtXMax.Text = FormatNumber((CDbl(strXMaxOld) + sngXNew - dblAverageX).ToString, intDecimals)
+        mtxtXMax.Text = FormatNumber((CDbl(strXMaxOld) + sngXNew - dblAverageX).ToString, intDecimals, , , TriState.False)
 
         'Set the top and bottom Y values
-        mtxtYMin.Text = FormatNumber((CDbl(strYMinOld) + sngYNew - dblAverageY).ToString, intDecimals)
-        mtxtYMax.Text = FormatNumber((CDbl(strYMaxOld) + sngYNew - dblAverageY).ToString, intDecimals)
+        mtxtYMin.Text = FormatNumber((CDbl(strYMinOld) + sngYNew - dblAverageY).ToString, intDecimals, , , TriState.False)
+        mtxtYMax.Text = FormatNumber((CDbl(strYMaxOld) + sngYNew - dblAverageY).ToString, intDecimals, , , TriState.False)
 
         'Take out trailing zeros 
         mtxtXMin.Text = StripTrailingZeros(mtxtXMin.Text)

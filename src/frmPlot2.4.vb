@@ -576,9 +576,9 @@ Partial Public Class frmPlot2
         txtZMin.Text = frmSystems.mtxtZMin.Text
         txtZMax.Text = frmSystems.mtxtZMax.Text
 
-        ' With an independent index set in the main window, its T bounds are copied. Otherwise the
-        ' T bounds fall back to the system's start and end times.
-        If frmSystems.mInDependentIndex <> -1 Then
+        ' With this window's independent indices set in the main window, its T bounds are copied.
+        ' Otherwise the T bounds fall back to the system's start and end times.
+        If frmSystems.mInDependentIndex2 <> -1 Then
             txtTMin.Text = frmSystems.mtxtTMin.Text
             txtTMax.Text = frmSystems.mtxtTMax.Text
         Else

@@ -577,16 +577,16 @@ Partial Public Class frmPlot2
         dblHalfWidthX = (CDbl(strXMax) - CDbl(strXMin)) * 0.5
         dblHalfWidthY = (CDbl(strYMax) - CDbl(strYMin)) * 0.5
 
-        ' FormatNumber rounds to 8 places and uses the current culture for digit grouping and
-        ' leading zeros. Trailing zeros are then stripped.
+        ' FormatNumber rounds to 8 places and uses the current culture for leading zeros, with no
+        ' digit grouping. Trailing zeros are then stripped.
         mtxt_XMin.Text = FormatNumber((dblMiddleX - (dblHalfWidthX * _
-            dblXFactor)).ToString, intNumberDecimalPlacesX, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+            dblXFactor)).ToString, intNumberDecimalPlacesX, TriState.UseDefault, TriState.UseDefault, TriState.False)
         mtxt_XMax.Text = FormatNumber((dblMiddleX + (dblHalfWidthX * _
-                                       dblXFactor)).ToString, intNumberDecimalPlacesX, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+                                       dblXFactor)).ToString, intNumberDecimalPlacesX, TriState.UseDefault, TriState.UseDefault, TriState.False)
         mtxt_YMin.Text = FormatNumber((dblMiddleY - (dblHalfWidthY * _
-                                      dblYFactor)).ToString, intNumberDecimalPlacesY, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+                                      dblYFactor)).ToString, intNumberDecimalPlacesY, TriState.UseDefault, TriState.UseDefault, TriState.False)
         mtxt_YMax.Text = FormatNumber((dblMiddleY + (dblHalfWidthY * _
-                                      dblYFactor)).ToString, intNumberDecimalPlacesY, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+                                      dblYFactor)).ToString, intNumberDecimalPlacesY, TriState.UseDefault, TriState.UseDefault, TriState.False)
 
         mtxt_XMin.Text = StripTrailingZeros(mtxt_XMin.Text)
         mtxt_XMax.Text = StripTrailingZeros(mtxt_XMax.Text)

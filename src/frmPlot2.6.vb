@@ -664,10 +664,12 @@ Partial Public Class frmPlot2
         If Not frmSystems.ValidNumber(txtXMin.Text, strMin) Then
             TabControl1.SelectedIndex = 3
             txtXMin.Focus()
+            Return False
         End If
         If Not frmSystems.ValidNumber(txtXmax.Text, strMax) Then
             TabControl1.SelectedIndex = 3
             txtXmax.Focus()
+            Return False
         End If
 
         ' Equal limits are allowed only when several solutions are plotted together.

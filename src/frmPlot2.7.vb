@@ -429,9 +429,7 @@ Partial Public Class frmPlot2
             mnuShowCoordinates.Text = "&Hide Coordinates"
             RenameContext2SubMenuItem(mnuShowCoordinates.Text, pboPlot2)
         Else
-            ' Setting Checked to False raises this handler once more. That second call finds
-            ' Checked already False and sets it again, which raises no further event.
-            chkCoordinates.Checked = False
+            mnuShowCoordinates.Text = "&Show Coordinates"
             RenameContext2SubMenuItem(mnuShowCoordinates.Text, pboPlot2)
         End If
         ShowContextMenu()

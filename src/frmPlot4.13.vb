@@ -312,7 +312,6 @@ Partial Public Class frmPlot4
 				End If
 			End If
 		Next
-		mblnCancelCalculating = False
 		HideProgressBar()
 		ShowGroupBoxes(True)
 		If mblnFocusT1 = True Then txtT1.Focus()
@@ -511,6 +510,8 @@ Partial Public Class frmPlot4
 		EmptyStacks()
 		EmptyStacks1()
 		EmptyStacks2()
+		EmptyStacks3()
+		EmptyStacks4()
 		UpdateXYMaxAndMin()
 		strCBOName = CType(sender, ComboBox).Name
 		Select Case strCBOName

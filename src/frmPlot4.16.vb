@@ -108,11 +108,11 @@ Partial Public Class frmPlot4
         ' Shifts both ends by (clicked point - old centre), so the clicked point becomes the new
         ' centre and the width of the range is kept. A range of 0 to 10 clicked at 2.5 becomes
         ' -2.5 to 7.5.
-        Xn0.Text = FormatNumber((CType(dblXNow, Double) + Dx - dblX0).ToString, intX)
-        Xnmax.Text = FormatNumber((CType(dblXMax, Double) + Dx - dblX0).ToString, intX)
+        Xn0.Text = FormatNumber((CType(dblXNow, Double) + Dx - dblX0).ToString, intX, , , TriState.False)
+        Xnmax.Text = FormatNumber((CType(dblXMax, Double) + Dx - dblX0).ToString, intX, , , TriState.False)
 
-        Yn0.Text = FormatNumber((CType(dblYNow, Double) + Dy - dblY0).ToString, intX)
-        Ynmax.Text = FormatNumber((CType(dblYMax, Double) + Dy - dblY0).ToString, intX)
+        Yn0.Text = FormatNumber((CType(dblYNow, Double) + Dy - dblY0).ToString, intX, , , TriState.False)
+        Ynmax.Text = FormatNumber((CType(dblYMax, Double) + Dy - dblY0).ToString, intX, , , TriState.False)
 
         Xn0.Text = StripTrailingZeros(Xn0.Text)
         Xnmax.Text = StripTrailingZeros(Xnmax.Text)

@@ -612,9 +612,9 @@ Partial Public Class frmPlot4
         Me.txtZMin.Text = frmSystems.mtxtZMin.Text
         Me.txtZMax.Text = frmSystems.mtxtZMax.Text
 
-        ' When mInDependentIndex is -1, the t window comes from the system's own start and end
+        ' When mInDependentIndex3 is -1, the t window comes from the system's own start and end
         ' times instead of the main window's boxes.
-        If frmSystems.mInDependentIndex <> -1 Then
+        If frmSystems.mInDependentIndex3 <> -1 Then
             Me.txtTMin.Text = frmSystems.mtxtTMin.Text
             Me.txtTMax.Text = frmSystems.mtxtTMax.Text
         Else

@@ -515,10 +515,10 @@ Partial Public Class frmPlot4
         dar = (CDbl(strxmax) - CDbl(strxmin)) * 0.5
         dar1 = (CDbl(strymin) - CDbl(strymax)) * 0.5
 
-        Ltxt_XMin.Text = FormatNumber((car - dar * iZoom_in_x).ToString, intdecimalplaces)
-        Ltxt_XMax.Text = FormatNumber((car + dar * iZoom_in_x).ToString, intdecimalplaces)
-        Ltxt_YMin.Text = FormatNumber((car1 - dar1 * iZoom_in_y).ToString, intdecimalplaces1)
-        Ltxt_YMax.Text = FormatNumber((car1 + dar1 * iZoom_in_y).ToString, intdecimalplaces1)
+        Ltxt_XMin.Text = FormatNumber((car - dar * iZoom_in_x).ToString, intdecimalplaces, , , TriState.False)
+        Ltxt_XMax.Text = FormatNumber((car + dar * iZoom_in_x).ToString, intdecimalplaces, , , TriState.False)
+        Ltxt_YMin.Text = FormatNumber((car1 - dar1 * iZoom_in_y).ToString, intdecimalplaces1, , , TriState.False)
+        Ltxt_YMax.Text = FormatNumber((car1 + dar1 * iZoom_in_y).ToString, intdecimalplaces1, , , TriState.False)
 
         Ltxt_XMin.Text = StripTrailingZeros(Ltxt_XMin.Text)
         Ltxt_XMax.Text = StripTrailingZeros(Ltxt_XMax.Text)

@@ -239,11 +239,13 @@ Partial Public Class frmPlot4
         If Not frmSystems.ValidNumber(txtXMin.Text, strMin) Then
             TabControl1.SelectedIndex = 3
             txtXMin.Focus()
+            Return False
         End If
 
         If Not frmSystems.ValidNumber(txtXmax.Text, strMax) Then
             TabControl1.SelectedIndex = 3
             txtXmax.Focus()
+            Return False
         End If
 
         ' When multiple solutions are being plotted, equal limits are accepted.
@@ -876,8 +878,7 @@ Partial Public Class frmPlot4
                 RenameContext2SubMenuItem(mnuShowCoordinates.Text, pboPlot3)
                 RenameContext2SubMenuItem(mnuShowCoordinates.Text, pboPlot4)
             Else
-                ' Setting Checked here raises this handler again whenever it changes the value.
-                chkCoordinates.Checked = False
+                mnuShowCoordinates.Text = "&Show Coordinates"
                 RenameContext2SubMenuItem(mnuShowCoordinates.Text, pboPlot2)
                 RenameContext2SubMenuItem(mnuShowCoordinates.Text, pboPlot3)
                 RenameContext2SubMenuItem(mnuShowCoordinates.Text, pboPlot4)

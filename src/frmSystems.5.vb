@@ -196,8 +196,8 @@ Partial Public Class frmSystems
         'Initialize the window size fields for Plot4.  These fields are
         'located in the Plot4 dialog.
 
-        mPlot2Width = 0
-        mPlot2Height = 0
+        mPlot4Width = 0
+        mPlot4Height = 0
         mInDependentIndex1 = -1
         mDependentIndex1 = -1
         mInDependentIndex2 = -1
@@ -279,8 +279,8 @@ Partial Public Class frmSystems
         'Initialize the window size fields for Plot4.  These fields are
         'located in the Plot4 dialog but we want them in our dialog.
 
-        mPlot2Width = 0
-        mPlot2Height = 0
+        mPlot4Width = 0
+        mPlot4Height = 0
         mInDependentIndex = -1
         mDependentIndex = -1
         mTabIndex = -1

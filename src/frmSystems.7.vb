@@ -981,6 +981,7 @@ Partial Public Class frmSystems
         End If
 
         ExposeVariables()
+        OneODEChecked()
 
     End Sub
     ''' <summary>

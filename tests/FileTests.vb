@@ -42,6 +42,9 @@ Public Class FileTests
                    Main.Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
                    Dim plot As Form = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
                    Ui.Find(plot, Function(c) c.Name = "txtXMax").Text = "5"
+                   Ui.Find(plot, Function(c) c.Name = "txtTMin").Text = "-2"
+                   Ui.Find(plot, Function(c) c.Name = "txtTMax").Text = "8"
+                   plot.Size = New Size(780, 660)
                    DirectCast(Ui.Find(plot, Function(c) c.Name = "btnAcceptWindow"), Button).PerformClick()
                    Ui.FileName = path
                    DirectCast(Ui.Find(plot, Function(c) c.Name = "btnSaveEnvironment"), Button).PerformClick()
@@ -54,10 +57,19 @@ Public Class FileTests
                    plot = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
                    Assert.True(plot.Visible)
                    Assert.Equal("5", Ui.Find(plot, Function(c) c.Name = "txtXMax").Text)
+                   Assert.Equal("-2", Ui.Find(plot, Function(c) c.Name = "txtTMin").Text)
+                   Assert.Equal("8", Ui.Find(plot, Function(c) c.Name = "txtTMax").Text)
+                   Assert.Equal(780, plot.Width)
                    Assert.Equal("-x", frm.txtYDot.Text)
                    Main.Click(plot, "Plot")
                    Assert.True(Main.BluePixels(plot) > 100)
                    Assert.Empty(Ui.Dialogs.FindAll(Function(d) Not d.Contains("Save") And Not d.Contains("Open") And Not d.Contains("delete")))
+                   ' After File > New the window opens again at its own size.
+                   plot.Close()
+                   frm.btnNew.PerformClick()
+                   frm = Main.Accept("y", "-x", "1", "0", "10")
+                   Main.Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
+                   Assert.NotEqual(780, If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm)).Width)
                End Sub)
         File.Delete(path)
     End Sub

@@ -1,0 +1,128 @@
+Imports System.Reflection
+
+Public Class PlotWindowFaultTests
+    Private Shared Function OpenPlot(ByVal frm As frmSystems, ByVal window As Integer) As Form
+        Main.Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
+        Dim plot As Form = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
+        Main.Click(plot, "Plot")
+        Return plot
+    End Function
+
+    Private Shared Function Box(ByVal plot As Form, ByVal name As String) As Control
+        Return Ui.Find(plot, Function(c) c.Name = name)
+    End Function
+
+    ''' <summary>Raises a control's protected mouse event as the pointer would.</summary>
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
+    End Sub
+
+    ''' <summary>Zooms out with the window's own command: Plot 1's button, the graph's menu in Plot 2 and 4.</summary>
+    Private Shared Sub ZoomOut(ByVal plot As Form)
+        If TypeOf plot Is frmPlot1 Then
+            Main.Click(plot, "Out")
+        Else
+            Raise(Box(plot, "pboPlot1"), "OnMouseEnter", EventArgs.Empty)
+            If TypeOf plot Is frmPlot2 Then DirectCast(plot, frmPlot2).mnuZoomOut.PerformClick() Else DirectCast(plot, frmPlot4).mnuZoomOut.PerformClick()
+        End If
+    End Sub
+
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    <InlineData(4)>
+    Public Sub WindowLimitsStayUsable(ByVal window As Integer)
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")
+                   Dim plot As Form = OpenPlot(frm, window)
+                   ' An invalid limit is refused and not used as 0.
+                   Box(plot, "txtXMax").Text = "abc"
+                   Main.Click(plot, "Accept")
+                   Assert.Equal({"'abc' is not a valid number."}, Ui.Dialogs.ToArray())
+                   Assert.Equal(10.0, If(window = 1, frmPlot1.global_XMax, If(window = 2, frmPlot2.global_XMax1, frmPlot4.global_XMax1)))
+                   ' Zooming out past 1000 writes limits that can be read again.
+                   Box(plot, "txtXMax").Text = "10"
+                   Main.Click(plot, "Accept")
+                   For i As Integer = 1 To 8
+                       ZoomOut(plot)
+                   Next
+                   Assert.Equal("2560", Box(plot, "txtXMax").Text)
+                   Assert.Single(Ui.Dialogs)
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(2)>
+    <InlineData(4)>
+    Public Sub ShowCoordinatesCanBeTickedAgain(ByVal window As Integer)
+        Ui.Run(Sub()
+                   Dim plot As Form = OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), window)
+                   Dim chk As CheckBox = DirectCast(Box(plot, "chkCoordinates"), CheckBox)
+                   chk.Checked = True
+                   chk.Checked = False
+                   chk.Checked = True
+                   Assert.True(chk.Checked)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Plot4UndoAfterChangingGraph3sVariablesKeepsXLimits()
+        Ui.Run(Sub()
+                   Dim plot As frmPlot4 = DirectCast(OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), 4), frmPlot4)
+                   Raise(Box(plot, "pboPlot3"), "OnMouseEnter", EventArgs.Empty)
+                   plot.mnuZoomIn.PerformClick()
+                   plot.cboIndependentVariable3.SelectedItem = "x"
+                   Raise(Box(plot, "pboPlot3"), "OnMouseEnter", EventArgs.Empty)
+                   plot.mnuUndo.PerformClick()
+                   Assert.Equal("-10", Box(plot, "txtXMin").Text)
+                   Assert.Equal("10", Box(plot, "txtXMax").Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OneTickedEquationDisablesPlot2And4()
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("-x", "-y", "1", "1", "10")
+                   frm.chkY.Checked = False
+                   Assert.False(frm.btnPlot2.Enabled Or frm.btnPlot4.Enabled)
+                   frm.chkY.Checked = True
+                   Assert.True(frm.btnPlot2.Enabled And frm.btnPlot4.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Plot4AbortStopsAFamilyOfSolutions()
+        Ui.Run(Sub()
+                   Dim plot As Form = OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), 4)
+                   Main.Click(plot, "Refresh")
+                   Main.Click(plot, "Vertical")
+                   Dim full As Integer = Main.BluePixels(plot)
+                   Main.Click(plot, "Refresh")
+                   Dim aborter As New Timer With {.Interval = 200}
+                   AddHandler aborter.Tick, Sub()
+                                                aborter.Stop()
+                                                DirectCast(Box(plot, "btnAbort"), Button).PerformClick()
+                                            End Sub
+                   aborter.Start()
+                   Main.Click(plot, "Vertical")
+                   Assert.True(Main.BluePixels(plot) < full \ 2, Main.BluePixels(plot) & " of " & full)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Plot1CentreOfScreenKeepsAZoomedWindow()
+        Ui.Run(Sub()
+                   Dim plot As Form = OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), 1)
+                   For i As Integer = 1 To 12
+                       Main.Click(plot, "In")
+                   Next
+                   Dim pbo As Control = Box(plot, "pboPlot")
+                   Raise(pbo, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, pbo.Width \ 3, pbo.Height \ 3, 0))
+                   Dim centre As MenuItem = pbo.ContextMenu.MenuItems.Cast(Of MenuItem).First(Function(m) m.Text = "&Make Center of Screen")
+                   centre.PerformClick()
+                   Assert.Empty(Ui.Dialogs)
+                   Assert.NotEqual(Box(plot, "txtXMin").Text, Box(plot, "txtXMax").Text)
+                   Assert.NotEqual(Box(plot, "txtTMin").Text, Box(plot, "txtTMax").Text)
+               End Sub)
+    End Sub
+End Class
