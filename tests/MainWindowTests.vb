@@ -15,6 +15,17 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub RecognisedFunctionsAreListed()
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.StartMain()
+                   Main.Click(frm, "View Recognized Functions and Operations")
+                   Dim list As frmFunctionList = Application.OpenForms.OfType(Of frmFunctionList)().Single()
+                   Assert.Contains("sin(t)", list.lstListFunctions.Items.Cast(Of Object)().Select(Function(i) i.ToString()))
+                   Assert.Contains("log10(t)", list.lstListFunctions.Items.Cast(Of Object)().Select(Function(i) i.ToString()))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EditSystemMenuUnlocksTheEquations()
         Ui.Run(Sub()
                    Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")

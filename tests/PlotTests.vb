@@ -38,6 +38,29 @@ Public Class PlotCommandTests
     End Sub
 
     <Fact>
+    Public Sub SlopeFieldIsDrawnInThePhasePlane()
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")
+                   Main.Click(frm, "Plot 1 Window")
+                   Dim plot As frmPlot1 = DirectCast(frmPlot1.mfrm, frmPlot1)
+                   plot.cboDependentVariable.SelectedItem = "y"
+                   plot.cboIndependentVariable.SelectedItem = "x"
+                   Dim pbo As PictureBox = DirectCast(Ui.Find(plot, Function(c) c.Name = "pboPlot"), PictureBox)
+                   Dim before As New Bitmap(pbo.Image)
+                   Main.Click(plot, "Slope Field")
+                   Dim after As Bitmap = DirectCast(pbo.Image, Bitmap)
+                   Dim changed As Integer
+                   For x As Integer = 0 To after.Width - 1 Step 2
+                       For y As Integer = 0 To after.Height - 1 Step 2
+                           If after.GetPixel(x, y) <> before.GetPixel(x, y) Then changed += 1
+                       Next
+                   Next
+                   Assert.True(changed > 200, changed.ToString)
+                   Assert.Empty(Ui.Dialogs)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FamilyOfSolutionsCannotBeClosedUntilItEnds()
         Ui.Run(Sub()
                    Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")
