@@ -39,8 +39,7 @@ Public Class FileTests
         Dim path As String = TempFile(extension)
         Ui.Run(Sub()
                    Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "10")
-                   Main.Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
-                   Dim plot As Form = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
+                   Dim plot As Form = Main.OpenPlot(frm, window)
                    Ui.Find(plot, Function(c) c.Name = "txtXMax").Text = "5"
                    Ui.Find(plot, Function(c) c.Name = "txtTMin").Text = "-2"
                    Ui.Find(plot, Function(c) c.Name = "txtTMax").Text = "8"
@@ -54,7 +53,7 @@ Public Class FileTests
                    frm.btnNew.PerformClick()
                    Ui.FileName = path
                    frm.StartEnvFileOpen()
-                   plot = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
+                   plot = Main.PlotWindow(window)
                    Assert.True(plot.Visible)
                    Assert.Equal("5", Ui.Find(plot, Function(c) c.Name = "txtXMax").Text)
                    Assert.Equal("-2", Ui.Find(plot, Function(c) c.Name = "txtTMin").Text)
@@ -68,8 +67,7 @@ Public Class FileTests
                    plot.Close()
                    frm.btnNew.PerformClick()
                    frm = Main.Accept("y", "-x", "1", "0", "10")
-                   Main.Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
-                   Assert.NotEqual(780, If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm)).Width)
+                   Assert.NotEqual(780, Main.OpenPlot(frm, window).Width)
                End Sub)
         File.Delete(path)
     End Sub

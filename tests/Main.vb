@@ -21,6 +21,16 @@ Public Module Main
         Return frm
     End Function
 
+    ''' <summary>Presses the main window's button for plot window 1, 2 or 4 and returns that window.</summary>
+    Public Function OpenPlot(ByVal frm As frmSystems, ByVal window As Integer) As Form
+        Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
+        Return PlotWindow(window)
+    End Function
+
+    Public Function PlotWindow(ByVal window As Integer) As Form
+        Return If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
+    End Function
+
     Public Function Click(ByVal frm As Control, ByVal text As String) As Control
         Dim btn As Control = Ui.Find(frm, Function(c) TypeOf c Is Button AndAlso c.Text.Replace("&", "") = text)
         ' A button on a tab page is reached by choosing its tab first.

@@ -2,8 +2,7 @@ Imports System.Reflection
 
 Public Class PlotWindowFaultTests
     Private Shared Function OpenPlot(ByVal frm As frmSystems, ByVal window As Integer) As Form
-        Main.Click(frm, "Plot " & window & If(window = 1, " Window", " Windows"))
-        Dim plot As Form = If(window = 1, frmPlot1.mfrm, If(window = 2, frmPlot2.mfrm, frmPlot4.mfrm))
+        Dim plot As Form = Main.OpenPlot(frm, window)
         Main.Click(plot, "Plot")
         Return plot
     End Function
