@@ -8,12 +8,15 @@ dotnet build tests/Systems.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly
 out=tests/bin/Release/net48
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 displayfile=$(mktemp)
+# A home of its own for each run, so that nothing Mono remembered (such as the file dialogs' last
+# folder in ~/.mono/mwf_config) reaches the tests.
+testhome=$(mktemp -d)
 Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$displayfile" 2>/dev/null &
 xvfb=$!
-trap 'kill $xvfb 2>/dev/null; rm -f "$displayfile"' EXIT
+trap 'kill $xvfb 2>/dev/null; rm -rf "$displayfile" "$testhome"' EXIT
 for i in $(seq 50); do [ -s "$displayfile" ] && break; sleep 0.1; done
 rm -f "$out/results.xml"
-(cd "$out" && PATH="$root/stubs:$PATH" DISPLAY=":$(cat "$displayfile")" MONO_IOMAP=all mono "$runner" Systems.Tests.dll -parallel none -noappdomain -xml results.xml "$@") || true
+(cd "$out" && HOME="$testhome" PATH="$root/stubs:$PATH" DISPLAY=":$(cat "$displayfile")" MONO_IOMAP=all mono "$runner" Systems.Tests.dll -parallel none -noappdomain -xml results.xml "$@") || true
 python3 - "$out/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:
