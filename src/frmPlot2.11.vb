@@ -129,9 +129,11 @@ Partial Public Class frmPlot2
 
     Private Sub btnMultipleSolutions_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnMultipleSolutions.Click
         ' This runs once per plot. A plot whose selected point fails HorizontalPointInWindow is
-        ' skipped.
+        ' skipped. An abort stops the family in both plots, and the flag is reset after both so
+        ' that a stale abort does not stop the next run.
         MultipleSolutions_Click(True, False)
-        MultipleSolutions_Click(False, True)
+        If Not mblnCancelCalculating Then MultipleSolutions_Click(False, True)
+        mblnCancelCalculating = False
     End Sub
 
     Private Sub MultipleSolutions_Click(ByVal blnInPlot1 As Boolean, ByVal blnInPlot2 As Boolean)
@@ -172,10 +174,8 @@ Partial Public Class frmPlot2
             End If
         End If
 
-        ' Both flags are reset so that a later single plot is not treated as multiple and a stale
-        ' abort does not stop the next run.
+        ' The flag is reset so that a later single plot is not treated as multiple.
         mblnPlotMultipleSolutions = False
-        mblnCancelCalculating = False
 
         HideProgressBar()
         ShowGroupBoxes(True)
@@ -187,9 +187,10 @@ Partial Public Class frmPlot2
 
     Private Sub btnMultipleSolutionsH_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnMultipleSolutionsH.Click
         ' This runs once per plot. A plot whose selected point fails VerticalPointInWindow is
-        ' skipped.
+        ' skipped. An abort stops the family in both plots.
         MultipleSolutionsH_Click(True, False)
-        MultipleSolutionsH_Click(False, True)
+        If Not mblnCancelCalculating Then MultipleSolutionsH_Click(False, True)
+        mblnCancelCalculating = False
     End Sub
 
     Private Sub MultipleSolutionsH_Click(ByVal blnInPlot1 As Boolean, ByVal blnInPlot2 As Boolean)
@@ -225,7 +226,6 @@ Partial Public Class frmPlot2
         End If
 
         mblnPlotMultipleSolutions = False
-        mblnCancelCalculating = False
 
         HideProgressBar()
         ShowGroupBoxes(True)

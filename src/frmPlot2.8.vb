@@ -122,9 +122,9 @@ Partial Public Class frmPlot2
 	''' </summary>
 	Private Sub TranslateMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
 	  Handles pboPlot2.MouseDown, pboPlot1.MouseDown
-		' Only a right click with chkCoordinates checked translates the point, so left clicks do
-		' nothing here.
-		If e.Button = MouseButtons.Right And chkCoordinates.Checked Then
+		' Only a left click with chkCoordinates checked translates the point; the right button
+		' is left to the context menu.
+		If e.Button = MouseButtons.Left And chkCoordinates.Checked Then
             'Transform mouse coordinates to plot coordinates
             Translate(mblnInPlot1, mblnInPlot2)
 		End If

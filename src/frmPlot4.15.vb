@@ -562,10 +562,12 @@ Partial Public Class frmPlot4
 
         If intActiveGraph = -1 Then
             '*** Plot in all four windows
+            ' An abort stops the family in all four windows.
             MultipleSolutions_Click(True, False, False, False)
-            MultipleSolutions_Click(False, False, True, False)
-            MultipleSolutions_Click(False, False, False, True)
-            MultipleSolutions_Click(False, True, False, False)
+            If Not mblnCancelCalculating Then MultipleSolutions_Click(False, False, True, False)
+            If Not mblnCancelCalculating Then MultipleSolutions_Click(False, False, False, True)
+            If Not mblnCancelCalculating Then MultipleSolutions_Click(False, True, False, False)
+            mblnCancelCalculating = False
             '*** No exit necessary.
         Else
             blnInPlot1 = False
@@ -590,8 +592,8 @@ Partial Public Class frmPlot4
         '*** Only let this run if the point is in the window.
         If Not HorizontalPointInWindow(blnInPlot1, blnInPlot2, blnInPlot3, blnInPlot4) Then Exit Sub
 
-        ' Both flags are set before the sweep and cleared after it, including after a cancel, so
-        ' the next run starts uncancelled.
+        ' Both flags are set before the sweep, so the next run starts uncancelled. A cancel is
+        ' left set after it, so that the caller skips the other windows.
         mblnCancelCalculating = False
         mblnPlotMultipleSolutions = True
         Dim intTotalSteps As Integer
@@ -625,7 +627,6 @@ Partial Public Class frmPlot4
         End If
 
         mblnPlotMultipleSolutions = False
-        mblnCancelCalculating = False
         HideProgressBar()
         ShowGroupBoxes(True)
     End Sub
@@ -660,10 +661,12 @@ Partial Public Class frmPlot4
 
         If intActiveGraph = -1 Then
             '*** Plot in all four windows
+            ' An abort stops the family in all four windows.
             MultipleSolutionsH_Click(True, False, False, False)
-            MultipleSolutionsH_Click(False, False, True, False)
-            MultipleSolutionsH_Click(False, False, False, True)
-            MultipleSolutionsH_Click(False, True, False, False)
+            If Not mblnCancelCalculating Then MultipleSolutionsH_Click(False, False, True, False)
+            If Not mblnCancelCalculating Then MultipleSolutionsH_Click(False, False, False, True)
+            If Not mblnCancelCalculating Then MultipleSolutionsH_Click(False, True, False, False)
+            mblnCancelCalculating = False
             '*** No exit necessary.
         Else
             blnInPlot1 = False
@@ -717,7 +720,6 @@ Partial Public Class frmPlot4
         End If
 
         mblnPlotMultipleSolutions = False
-        mblnCancelCalculating = False
         HideProgressBar()
         ShowGroupBoxes(True)
     End Sub

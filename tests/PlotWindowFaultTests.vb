@@ -124,4 +124,50 @@ Public Class PlotWindowFaultTests
                    Assert.NotEqual(Box(plot, "txtTMin").Text, Box(plot, "txtTMax").Text)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Plot2RecentresOnALeftClickOnly()
+        Ui.Run(Sub()
+                   Dim plot As Form = OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), 2)
+                   DirectCast(Box(plot, "chkCoordinates"), CheckBox).Checked = True
+                   Dim pbo As Control = Box(plot, "pboPlot1")
+                   Dim limits As Func(Of String) = Function() Box(plot, "txtTMin").Text & " " & Box(plot, "txtTMax").Text & " " & Box(plot, "txtXMin").Text & " " & Box(plot, "txtXMax").Text
+                   Dim before As String = limits()
+                   Raise(pbo, "OnMouseEnter", EventArgs.Empty)
+                   Raise(pbo, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, pbo.Width \ 3, pbo.Height \ 3, 0))
+                   Raise(pbo, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, pbo.Width \ 3, pbo.Height \ 3, 0))
+                   Assert.Equal(before, limits())
+                   Raise(pbo, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, pbo.Width \ 3, pbo.Height \ 3, 0))
+                   Assert.NotEqual(before, limits())
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(2)>
+    <InlineData(4)>
+    Public Sub OneAbortStopsTheFamilyInEveryGraph(ByVal window As Integer)
+        Ui.Run(Sub()
+                   Dim plot As Form = OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), window)
+                   ' No graph of Plot 4 is a phase plane, so the family runs in all four.
+                   If window = 4 Then DirectCast(plot, frmPlot4).cboIndependentVariable1.SelectedItem = "t"
+                   Main.Click(plot, "Refresh")
+                   Dim abort As Button = DirectCast(Box(plot, "btnAbort"), Button)
+                   Dim aborts As Integer
+                   Dim aborter As New Timer With {.Interval = 200}
+                   AddHandler aborter.Tick, Sub()
+                                                If Not abort.Visible Then Exit Sub
+                                                aborts += 1
+                                                abort.PerformClick()
+                                            End Sub
+                   aborter.Start()
+                   Main.Click(plot, "Vertical")
+                   aborter.Stop()
+                   Dim last As PictureBox = DirectCast(Box(plot, "pboPlot2"), PictureBox)
+                   Assert.Equal(1, aborts)
+                   Assert.Equal(0, Main.BluePixels(DirectCast(last.Image, Bitmap)))
+                   ' The next family runs uncancelled.
+                   Main.Click(plot, "Vertical")
+                   Assert.True(Main.BluePixels(DirectCast(last.Image, Bitmap)) > 100)
+               End Sub)
+    End Sub
 End Class
