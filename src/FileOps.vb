@@ -333,14 +333,14 @@ Public Class FileOps
   End Function
 
   ''' <summary>
-  ''' Only a backslash counts as a separator, and the name is cut at the first dot. For example,
-  ''' "C:\a\model.v2.sys" gives "model".
+  ''' A backslash or the platform's own separator ends the folder part, and the name is cut at the
+  ''' first dot. For example, "C:\a\model.v2.sys" and "/a/my.dir/model.v2.sys" give "model".
   ''' </summary>
   Private Function GetFileName(ByVal flname As String) As String
     'Get last slash
     Dim j As Integer = -1
     For i As Integer = 0 To flname.Length - 1
-      If flname.Substring(i, 1) = "\" Then j = i
+      If flname.Substring(i, 1) = "\" Or flname.Substring(i, 1) = IO.Path.DirectorySeparatorChar Then j = i
     Next
     'Remove path
     GetFileName = flname.Substring(j + 1)
@@ -353,14 +353,14 @@ Public Class FileOps
   End Function
 
   ''' <summary>
-  ''' The result is everything after the first dot of the name. For example, "C:\a\model.v2.sys"
-  ''' gives "v2.sys", and "C:\a\model" gives "".
+  ''' The result is everything after the first dot of the name, the folder part being cut as in
+  ''' GetFileName. For example, "C:\a\model.v2.sys" gives "v2.sys", and "/a/my.dir/model" gives "".
   ''' </summary>
   Private Function GetExtension(ByVal flname As String) As String
     'Get last slash
     Dim j As Integer = -1
     For i As Integer = 0 To flname.Length - 1
-      If flname.Substring(i, 1) = "\" Then j = i
+      If flname.Substring(i, 1) = "\" Or flname.Substring(i, 1) = IO.Path.DirectorySeparatorChar Then j = i
     Next
     'Remove path
     GetExtension = flname.Substring(j + 1)

@@ -1,9 +1,11 @@
 Imports System.IO
 
 Public Class FileTests
+    ''' <summary>A file in a folder of its own that has a dot in its name.</summary>
     Private Shared Function TempFile(ByVal extension As String) As String
-        Dim path As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "systems-test-" & Guid.NewGuid.ToString("N") & "." & extension)
-        Return path
+        Dim folder As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "systems-test." & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return System.IO.Path.Combine(folder, "osc." & extension)
     End Function
 
     <Fact>
@@ -17,10 +19,12 @@ Public Class FileTests
                    Ui.FileName = path
                    frm.StartFileSave()
                    Assert.True(File.Exists(path))
+                   Assert.Equal(" Systems of ODEs (File: osc)", frm.Text)
                    Ui.Answer = DialogResult.Yes
                    frm.btnNew.PerformClick()
                    Assert.Equal("", frm.txtXDot.Text)
                    frm.StartFileOpen()
+                   Assert.Equal(" Systems of ODEs (File: osc)", frm.Text)
                    Assert.Equal("y", frm.txtXDot.Text)
                    Assert.Equal("-a*x", frm.txtYDot.Text)
                    Assert.Equal("1", frm.txtX.Text)
@@ -28,7 +32,7 @@ Public Class FileTests
                    Assert.Equal("7", frm.txtT1.Text)
                    Assert.Equal("2", frm.txtA.Text)
                End Sub)
-        File.Delete(path)
+        Directory.Delete(System.IO.Path.GetDirectoryName(path), True)
     End Sub
 
     <Theory>
@@ -69,6 +73,6 @@ Public Class FileTests
                    frm = Main.Accept("y", "-x", "1", "0", "10")
                    Assert.NotEqual(780, Main.OpenPlot(frm, window).Width)
                End Sub)
-        File.Delete(path)
+        Directory.Delete(System.IO.Path.GetDirectoryName(path), True)
     End Sub
 End Class
