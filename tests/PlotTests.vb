@@ -67,7 +67,7 @@ Public Class PlotCommandTests
                    Dim closer As New Timer With {.Interval = 100}
                    AddHandler closer.Tick, Sub()
                                                closer.Stop()
-                                               plot.Close()
+                                               Ui.CloseFromTitleBar(plot)
                                            End Sub
                    closer.Start()
                    Main.Click(plot, "Vertical")

@@ -1,5 +1,6 @@
 Imports System.Collections.Concurrent
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -103,6 +104,30 @@ Public Module Ui
                 If btn IsNot Nothing Then btn.PerformClick() Else frm.DialogResult = DialogResult.Cancel
             End If
         Next
+    End Sub
+
+    <DllImport("libX11.so.6")> Private Function XOpenDisplay(ByVal name As IntPtr) As IntPtr
+    End Function
+    <DllImport("libX11.so.6")> Private Function XInternAtom(ByVal display As IntPtr, ByVal name As String, ByVal onlyIfExists As Boolean) As Long
+    End Function
+    <DllImport("libX11.so.6")> Private Function XSendEvent(ByVal display As IntPtr, ByVal window As IntPtr, ByVal propagate As Boolean, ByVal mask As IntPtr, ByVal xevent() As Long) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Function XCloseDisplay(ByVal display As IntPtr) As Integer
+    End Function
+
+    ''' <summary>Sends the form the close that a window manager sends: WM_PROTOCOLS / WM_DELETE_WINDOW.</summary>
+    Public Sub CloseFromTitleBar(ByVal frm As Form)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        ' An XClientMessageEvent laid out in the longs of an XEvent.
+        Dim xevent(23) As Long
+        xevent(0) = 33
+        xevent(3) = display.ToInt64
+        xevent(4) = frm.Handle.ToInt64
+        xevent(5) = XInternAtom(display, "WM_PROTOCOLS", False)
+        xevent(6) = 32
+        xevent(7) = XInternAtom(display, "WM_DELETE_WINDOW", False)
+        XSendEvent(display, frm.Handle, False, IntPtr.Zero, xevent)
+        XCloseDisplay(display)
     End Sub
 
     Public Function Find(ByVal parent As Control, ByVal test As Func(Of Control, Boolean)) As Control
