@@ -79,7 +79,7 @@ Public Class FileOps
     End If
 
     'Make shure we open only files with specified extension
-    If StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension) <> 0 Then
+    If StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension, CompareMethod.Text) <> 0 Then
       MsgBox("Not a valid file.")
       _TextLoad = ""
       Return False
@@ -107,10 +107,10 @@ Public Class FileOps
     End If
 
     'Make shure we open only files with specified extension
-    If StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension) <> 0 And _
-      StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension1) <> 0 And _
-      StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension2) <> 0 And _
-      StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension4) <> 0 Then
+    If StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension, CompareMethod.Text) <> 0 And _
+      StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension1, CompareMethod.Text) <> 0 And _
+      StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension2, CompareMethod.Text) <> 0 And _
+      StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension4, CompareMethod.Text) <> 0 Then
       MsgBox("Not a valid file.")
       _TextLoad = ""
       Return False
@@ -172,6 +172,7 @@ Public Class FileOps
     Dim firstTime As Boolean
 
     fr = New StreamReader(Filename)
+    Try
     firstTime = True
     ' The window number decides how many size, index and trailing lines follow, so it has to be
     ' read first.
@@ -266,7 +267,9 @@ Public Class FileOps
     ' This line exists in the file only for window 4.
     If frmSystems.mintWhichPlotWindow = 4 Then frmSystems.mcboUp = fr.ReadLine
 
-    fr.Close()
+    Finally
+      fr.Close()
+    End Try
     fr = Nothing
 
     _FileName = GetFileName(Filename)
@@ -291,7 +294,7 @@ Public Class FileOps
     End If
 
     'Make shure we open only files with specified extension
-    If StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension) <> 0 Then
+    If StrComp(GetExtension(_OpenFileDialog.FileName), _FileExtension, CompareMethod.Text) <> 0 Then
       MsgBox("Not a valid file.")
       _TextLoad = ""
       Return False
