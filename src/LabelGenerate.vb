@@ -48,6 +48,9 @@ Public Class LabelGenerate
 
         ' Source and target sizes match, so the image is copied unscaled.
         G.DrawImage(bmp, targetRect, 0, 0, intWidth, intHeight, GraphicsUnit.Pixel)
+        G2.Dispose()
+        bmp.Dispose()
+        SF.Dispose()
     End Sub
 
     ''' <summary>
@@ -73,6 +76,8 @@ Public Class LabelGenerate
         targetRect = New Rectangle(CInt(fX), CInt(fY), intWidth, intHeight)
 
         G.DrawImage(bmp, targetRect, 0, 0, intWidth, intHeight, GraphicsUnit.Pixel)
+        G2.Dispose()
+        bmp.Dispose()
     End Sub
 
     Public Shared Sub DrawHorizontal(ByVal G As Graphics, ByVal strText As String, ByVal font As Font, ByVal brush As Brush, ByVal fX As Double, ByVal fY As Double)
@@ -95,6 +100,8 @@ Public Class LabelGenerate
         targetRect = New Rectangle(CInt(fX), CInt(fY), intWidth, intHeight)
 
         G.DrawImage(bmp, targetRect, 0, 0, intWidth, intHeight, GraphicsUnit.Pixel)
+        G2.Dispose()
+        bmp.Dispose()
     End Sub
 
     Public Shared Sub DrawTextLowerMiddle(ByVal G As Graphics, ByVal strText As String, ByVal intPlotWidth As Integer, ByVal intPlotHeight As Integer)
