@@ -20,7 +20,7 @@ Public Class frmFontSize
         DialogResult = DialogResult.OK
         ' The size items are strings such as "14", converted implicitly on assignment under Option
         ' Strict Off, so a 14 point choice is stored as the number 14.
-        frmSystems.msngFontSize = cboFontSize.SelectedItem
+        If cboFontSize.SelectedItem IsNot Nothing Then frmSystems.msngFontSize = cboFontSize.SelectedItem
 
         ' All seven readouts get the same size and style, so a new readout field must be added to
         ' both branches.
