@@ -177,7 +177,7 @@ Public Class frmHeun
         s = s & ConstructStringFromListView()
         f.TextSave = s
         If f.FileSaveText() Then
-            Me.Text = " " & Me.Text & " (Saved: " & f.FileName & ")"
+            Me.Text = " " & frmNewton.BaseTitle(Me.Text) & " (Saved: " & f.FileName & ")"
         End If
     End Sub
 
@@ -190,7 +190,7 @@ Public Class frmHeun
         Dim s As String = ConstructStringFromListView()
         f.TextSave = s
         If f.FileSaveText() Then
-            Me.Text = " " & Me.Text & " (Exported: " & f.FileName & ")"
+            Me.Text = " " & frmNewton.BaseTitle(Me.Text) & " (Exported: " & f.FileName & ")"
         End If
     End Sub
 

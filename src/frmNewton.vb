@@ -185,7 +185,7 @@ Public Class frmNewton
         strText &= ConstructStringFromListView()
         FTData.TextSave = strText
         If FTData.FileSaveText() Then
-            Me.Text = " " & Me.Text & " (Saved: " & FTData.FileName & ")"
+            Me.Text = " " & BaseTitle(Me.Text) & " (Saved: " & FTData.FileName & ")"
         End If
 
     End Sub
@@ -196,9 +196,22 @@ Public Class frmNewton
         strText = ConstructStringFromListView()
         FTData.TextSave = strText
         If FTData.FileSaveText() Then
-            Me.Text = " " & Me.Text & " (Exported: " & FTData.FileName & ")"
+            Me.Text = " " & BaseTitle(Me.Text) & " (Exported: " & FTData.FileName & ")"
         End If
     End Sub
+
+    ''' <summary>
+    ''' The caption without its leading spaces and any earlier saved or exported note, so that
+    ''' only the latest file is named. The Heun and RK4 tables use it too.
+    ''' </summary>
+    Friend Shared Function BaseTitle(ByVal strTitle As String) As String
+        strTitle = strTitle.TrimStart()
+        Dim intPos As Integer = strTitle.IndexOf(" (Saved: ")
+        If intPos >= 0 Then strTitle = strTitle.Substring(0, intPos)
+        intPos = strTitle.IndexOf(" (Exported: ")
+        If intPos >= 0 Then strTitle = strTitle.Substring(0, intPos)
+        Return strTitle
+    End Function
 
     Private Sub btnT1toT0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnT1toT0.Click
         Dim t0 As String

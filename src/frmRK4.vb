@@ -191,7 +191,7 @@ Partial Public Class frmRK4
         If mFile.FileSaveText() Then
             ' The caption text is built on the current caption, so each save adds another note to
             ' it.
-            Me.Text = " " & Me.Text & " (Saved: " & mFile.FileName & ")"
+            Me.Text = " " & frmNewton.BaseTitle(Me.Text) & " (Saved: " & mFile.FileName & ")"
         End If
     End Sub
 
@@ -206,7 +206,7 @@ Partial Public Class frmRK4
 
         mFile.TextSave = mstrTitle
         If mFile.FileSaveText() Then
-            Me.Text = " " & Me.Text & " (Exported: " & mFile.FileName & ")"
+            Me.Text = " " & frmNewton.BaseTitle(Me.Text) & " (Exported: " & mFile.FileName & ")"
         End If
     End Sub
 
