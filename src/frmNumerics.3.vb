@@ -532,7 +532,7 @@ Partial Public Class frmNumerics
             lngNoOfSteps = -lngNoOfSteps + 1
             dblStep = -dblStep
         End If
-        intNoOfSteps = lngNoOfSteps
+        intNoOfSteps = CInt(Math.Min(lngNoOfSteps, MAXIMUM_NO_OF_STEPS + 1L))
 
         ' The message shows the time of the last row that the capped count allows.
         If intNoOfSteps > MAXIMUM_NO_OF_STEPS Then
@@ -704,7 +704,7 @@ Partial Public Class frmNumerics
         ' Taken after any sign change, so the half step carries the direction of the run.
         dblHalfStep = dblStep * 0.5
 
-        intNoOfSteps = lngNoOfSteps
+        intNoOfSteps = CInt(Math.Min(lngNoOfSteps, MAXIMUM_NO_OF_STEPS + 1L))
 
         If intNoOfSteps > MAXIMUM_NO_OF_STEPS Then
             intNoOfSteps = MAXIMUM_NO_OF_STEPS

@@ -59,7 +59,7 @@ Partial Public Class frmNumerics
 
         half_step_size = 0.5 * step_size
         sixth_step_size = step_size / 6
-        i = CInt(n)
+        i = CInt(Math.Min(n, MAXIMUM_NO_OF_STEPS + 1L))
 
         ' Past the cap, the table is cut short and the message reports the time at which it ends.
         If i > MAXIMUM_NO_OF_STEPS Then

@@ -738,7 +738,7 @@ Partial Public Class frmNumerics
             intnofsteps = -intnofsteps + 1
             st = -st
         End If
-        n = CInt(intnofsteps)
+        n = CInt(Math.Min(intnofsteps, MAXIMUM_NO_OF_STEPS))
         Return True
     End Function
 
