@@ -904,7 +904,7 @@ Partial Public Class frmPlot1
                 mSystem.init_variables(5) = mstrYMouseCoordinate
         End Select
         If frmSystems.ValidNumber(mSystem.t_start, s2) = 0 Then
-            Exit Sub
+            GoTo RestoreValues
         End If
         oldvalue1 = CDbl(s2)
 
@@ -917,7 +917,7 @@ Partial Public Class frmPlot1
                 For j = 0 To 5
                     If (mSystem.variables(j) = True) Then
                         If frmSystems.ValidNumber(mSystem.init_variables(j), s2) = 0 Then
-                            Exit Sub
+                            GoTo RestoreValues
                         End If
                         variable_values(j) = CDbl(s2)
                         pvar = frmNumerics.ConvertIndexToVariableName(j)
@@ -984,6 +984,8 @@ Partial Public Class frmPlot1
                 ratio = 0.5 * pboPlot.Width / System.Math.Min(nunits_x, nunits_y) - 2
                 mnum = 1 / Math.Sqrt((x_0 - x_dot) ^ 2 + (y_0 - y_dot) ^ 2)
                 mnum1 = 1 / Math.Sqrt((x_1 - x_dot) ^ 2 + (y_1 - y_dot) ^ 2)
+                ' At a rest point both ends fall on the click and there is no direction to draw.
+                If Single.IsInfinity(mnum) Or Single.IsInfinity(mnum1) Then GoTo RestoreValues
                 PG.DrawLine(myPen, _
                     x_dot + ratio * (x_0 - x_dot) * mnum, _
                     y_dot + ratio * (y_0 - y_dot) * mnum, _
@@ -1000,6 +1002,7 @@ Partial Public Class frmPlot1
                 '
             End If
         End If
+RestoreValues:
         ' Puts back the initial values and t_start saved at the start.
         For j = 0 To 5
             If (mSystem.variables(j) = True) Then
