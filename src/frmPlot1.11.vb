@@ -113,7 +113,7 @@ Partial Public Class frmPlot1
         strIndependentVariable = cboIndependentVariable.SelectedItem.ToString
         strDependentVariable = cboDependentVariable.SelectedItem.ToString
 
-        For intColumn = 1 To mgrid_x + 2
+        For intColumn = 1 To mgrid_x + 1
 
             dblIndex = global_XMin + (2 * intColumn - 2) * RangeX
 
@@ -160,7 +160,7 @@ Partial Public Class frmPlot1
 
                 ' On success ValidNumber leaves the parsed number's text in its second argument,
                 ' which is why ErrorMessage is converted here.
-                If Not frmSystems.ValidNumber(mSystem.t_start, ErrorMessage) Then Exit Sub
+                If Not frmSystems.ValidNumber(mSystem.t_start, ErrorMessage) Then GoTo RestoreValues
                 Num = CDbl(ErrorMessage)
 
                 ' Set the appropriate parameter values:
@@ -176,7 +176,7 @@ Partial Public Class frmPlot1
                         For intStartingValue = 0 To NUMBER_OF_ODES                         ' Set the initial conditions
 
                             If mSystem.variables(intStartingValue) Then
-                                If Not frmSystems.ValidNumber(mSystem.init_variables(intStartingValue), ErrorMessage) Then Exit Sub
+                                If Not frmSystems.ValidNumber(mSystem.init_variables(intStartingValue), ErrorMessage) Then GoTo RestoreValues
                                 dblOrigin(intStartingValue) = CDbl(ErrorMessage)
                                 strVariableName = frmNumerics.ConvertIndexToVariableName(intStartingValue)
                                 mEquation(intIndex).SetVariable(strVariableName, dblOrigin(intStartingValue))
@@ -242,8 +242,10 @@ Partial Public Class frmPlot1
                         length1 = CSng(1 / Math.Sqrt(((new_x1 - iXorig) ^ 2) + ((new_y1 - iYorig) ^ 2)))
                         length2 = CSng(1 / Math.Sqrt(((new_x - iXorig) ^ 2) + ((new_y - iYorig) ^ 2)))
 
-                        PG.DrawLine(myPen, iXorig + WorldFactor * (new_x1 - iXorig) * length1, iYorig + WorldFactor * (new_y1 - iYorig) * length1, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2)
-                        If cboVector.Checked Then PlotDot(PG, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2, MyColor.Brown, 4)
+                        If Not Single.IsInfinity(length1) AndAlso Not Single.IsInfinity(length2) Then
+                            PG.DrawLine(myPen, iXorig + WorldFactor * (new_x1 - iXorig) * length1, iYorig + WorldFactor * (new_y1 - iYorig) * length1, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2)
+                            If cboVector.Checked Then PlotDot(PG, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2, MyColor.Brown, 4)
+                        End If
                     End If
 
                 End If 'IF abs(sngMagnitude) > FACTOR
@@ -251,6 +253,7 @@ Partial Public Class frmPlot1
             Next intRow
         Next intColumn
 
+RestoreValues:
         ' reset the init_variables for those used.
         For intStartingValue = 0 To NUMBER_OF_ODES
 
