@@ -625,15 +625,15 @@ Partial Public Class frmPlot1
 
         If CDbl(strt0) < CDbl(strt1) Then
             lblTimeDirection.Text = mstrForward
-            btnBackwards.Text = "&Forwards"
-            btnBackwards1.Text = "&Forwards"
-            mnuBackwards.Text = "&Forwards"
-
-        Else
-            lblTimeDirection.Text = mstrBackward
             btnBackwards.Text = "&Backwards"
             btnBackwards1.Text = "&Backwards"
             mnuBackwards.Text = "&Backwards"
+
+        Else
+            lblTimeDirection.Text = mstrBackward
+            btnBackwards.Text = "&Forwards"
+            btnBackwards1.Text = "&Forwards"
+            mnuBackwards.Text = "&Forwards"
 
 
         End If

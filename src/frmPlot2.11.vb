@@ -399,18 +399,18 @@ Partial Public Class frmPlot2
         ' When T0 equals T1, this falls into the backward branch.
         If CDbl(strVar0) < CDbl(strVar1) Then 'Positive time interval
             lblTimeDirection.Text = mstrForward
-            btnBackwards.Text = "&Forwards"
-            btnBackwards1.Text = "&Forwards"
-            mnuBackwards.Text = "&Forwards"
+            btnBackwards.Text = "&Backwards"
+            btnBackwards1.Text = "&Backwards"
+            mnuBackwards.Text = "&Backwards"
             ' mnuBackwards is renamed first so its new text can be found by position in
             ' ContextMenu1 and written to the same position in pboPlot2's copy. If the text is not
             ' in ContextMenu1, the index is -1 and nothing is renamed.
             RenameContext2MenuItem(mnuBackwards.Text, pboPlot2)
         Else 'negative time interval
             lblTimeDirection.Text = mstrBackward
-            btnBackwards.Text = "&Backwards"
-            btnBackwards1.Text = "&Backwards"
-            mnuBackwards.Text = "&Backwards"
+            btnBackwards.Text = "&Forwards"
+            btnBackwards1.Text = "&Forwards"
+            mnuBackwards.Text = "&Forwards"
             RenameContext2MenuItem(mnuBackwards.Text, pboPlot2)
         End If
 

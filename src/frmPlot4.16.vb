@@ -194,9 +194,9 @@ Partial Public Class frmPlot4
         If CType(dblTo, Double) < CType(dblT1, Double) Then
 
             lblTimeDirection.Text = mstrForward
-            btnBackwards.Text = "&Forwards"
-            btnBackwards1.Text = "&Forwards"
-            mnuBackwards.Text = "&Forwards"
+            btnBackwards.Text = "&Backwards"
+            btnBackwards1.Text = "&Backwards"
+            mnuBackwards.Text = "&Backwards"
             ' Reads mnuBackwards.Text, so it must come after that text is set. Only the pboPlot2
             ' context menu is renamed.
             RenameContext2MenuItem(mnuBackwards.Text, pboPlot2)
@@ -204,9 +204,9 @@ Partial Public Class frmPlot4
         Else
 
             lblTimeDirection.Text = mstrBackward
-            btnBackwards.Text = "&Backwards"
-            btnBackwards1.Text = "&Backwards"
-            mnuBackwards.Text = "&Backwards"
+            btnBackwards.Text = "&Forwards"
+            btnBackwards1.Text = "&Forwards"
+            mnuBackwards.Text = "&Forwards"
             RenameContext2MenuItem(mnuBackwards.Text, pboPlot2)
 
         End If
