@@ -670,7 +670,7 @@ Partial Public Class frmPlot1
         Return text
     End Function
 
-    Public Shared Sub MakeNumberPretty(ByVal strX As String)
+    Public Shared Sub MakeNumberPretty(ByRef strX As String)
         strX = CDbl(strX).ToString
     End Sub
 
