@@ -557,7 +557,11 @@ Partial Public Class frmPlot2
         End If
 
         'This creates the solid horizontal border at the top of pboPlot2
-        G2.DrawLine(New Pen(Color.Black, 2), 0, 1, mintPlotWidth, 1)
+        Using borderPen As New Pen(Color.Black, 2)
+            G2.DrawLine(borderPen, 0, 1, mintPlotWidth, 1)
+        End Using
+        G1.Dispose()
+        G2.Dispose()
 
     End Sub
 
