@@ -654,11 +654,11 @@ Partial Public Class frmPlot2
 
 
         End If
-        ' Both plots are cleared but only the flagged one is redrawn. btnUndo_Click calls this
-        ' once per plot, so both come back.
-        ClearGraphics(True, False)
-        ClearGraphics(False, True)
+        ' The flagged plot is cleared and redrawn, and the other one too when it shares a variable,
+        ' as after a zoom. btnUndo_Click calls this once per plot, so both come back.
+        ClearGraphics(blnInPlot1, blnInPlot2)
         Plot(PlotType.Clear, blnInPlot1, blnInPlot2)
+        ClearOtherGraphics(blnInPlot1, blnInPlot2)
 
     End Sub
 
