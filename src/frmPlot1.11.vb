@@ -293,8 +293,8 @@ RestoreValues:
     End Sub
     ''' <summary>
     ''' Only points far beyond the window count as outside, so a curve may run somewhat off screen
-    ''' first. Each side's limit is 5 times the absolute value of that window bound. Example:
-    ''' global_XMin = 1 and global_XMax = 3 make x outside only above 15 or below -5.
+    ''' first. Both limits of an axis are 5 times the larger absolute value of its bounds. Example:
+    ''' global_XMin = 1 and global_XMax = 3 make x outside only above 15 or below -15.
     ''' </summary>
     Public Shared Function OutsideWindow(ByVal x1 As Double, ByVal y1 As Double) As Boolean
         ' Returns whether the x,y coordinates are outside the current window.
@@ -308,11 +308,11 @@ RestoreValues:
 
         ' Else return whether it is off the screen
 
-        If x1 > dblSigma * Abs(global_XMax) Or x1 < -dblSigma * Math.Abs(global_XMin) Then
+        If x1 > dblSigma * Max(Abs(global_XMax), Abs(global_XMin)) Or x1 < -dblSigma * Max(Abs(global_XMax), Abs(global_XMin)) Then
             Return True
         End If
 
-        If y1 > dblSigma * Abs(global_YMax) Or y1 < -dblSigma * Math.Abs(global_YMin) Then
+        If y1 > dblSigma * Max(Abs(global_YMax), Abs(global_YMin)) Or y1 < -dblSigma * Max(Abs(global_YMax), Abs(global_YMin)) Then
             Return True
         End If
 

@@ -475,7 +475,7 @@ Partial Public Class frmPlot2
 
 
         If frmSystems.ValidNumber(mSystem.t_start, strInput6) = False Then
-            Exit Sub
+            GoTo RestoreSlopeValues
         End If
 
         dblT = CDbl(strInput6)
@@ -490,7 +490,7 @@ Partial Public Class frmPlot2
                 For intElement = 0 To 5
                     If mSystem.variables(intElement) = True Then
                         If frmSystems.ValidNumber(mSystem.init_variables(intElement), strInput6) = False Then
-                            Exit Sub
+                            GoTo RestoreSlopeValues
                         Else
                             TempVariables(intElement) = CDbl(strInput6)  'bug fix 3/13/2005
                         End If
@@ -554,6 +554,8 @@ Partial Public Class frmPlot2
                 ' they are scaled.
                 sngFactor1 = CSng(1.0 / Math.Sqrt((sngX - sngX4) ^ 2 + (sngY - sngY4) ^ 2))
                 sngFactor2 = CSng(1.0 / Math.Sqrt((sngX3 - sngX4) ^ 2 + (sngY3 - sngY4) ^ 2))
+                ' At a rest point both ends fall on the click and there is no direction to draw.
+                If Single.IsInfinity(sngFactor1) Or Single.IsInfinity(sngFactor2) Then GoTo RestoreSlopeValues
                 PG.DrawLine(myPen, sngX4 + sngScale2 * (sngX - sngX4) * sngFactor1, sngY4 + sngScale2 * (sngY - sngY4) * sngFactor1, _
                                     sngX4 + sngScale2 * (sngX3 - sngX4) * sngFactor2, sngY4 + sngScale2 * (sngY3 - sngY4) * sngFactor2)
                 If cboVector.Checked = True Then
@@ -562,6 +564,7 @@ Partial Public Class frmPlot2
             End If
         End If
 
+RestoreSlopeValues:
         'end of continued plotting
         'reset variables
         For intElement = 0 To 5
@@ -713,10 +716,10 @@ Partial Public Class frmPlot2
         End If
 
         'start plotting
-        For i = 1 To intXPosition + 2    'do a vector every 1 vectors along the x axis, this is not an option now. step is always 1
+        For i = 1 To intXPosition + 1    'do a vector every 1 vectors along the x axis, this is not an option now. step is always 1
 
             ' Columns sit at xmin + (i-1)*range/n. Example: x from -5 to 5 with n = 10 gives -5,
-            ' -4, ..., 5, and i = n+2 adds one more column at 6, beyond the right edge.
+            ' -4, ..., 5, stopping at the right edge.
             dblX1 = dblMinX + (2 * i - 2) * dblDeltaX
             ' The independent value is set once per column; the dependent value is set for each
             ' row inside.
@@ -779,7 +782,7 @@ Partial Public Class frmPlot2
                 ' The equations are primed again at every grid point because the strings in
                 ' mSystem changed. Any invalid value ends the whole field.
                 If frmSystems.ValidNumber(mSystem.t_start, strInput5) = False Then
-                    Exit Sub
+                    GoTo RestoreFieldValues
                 Else
                     sngT = CDbl(strInput5)
                 End If
@@ -793,7 +796,7 @@ Partial Public Class frmPlot2
                         For intElement = 0 To 5
                             If mSystem.variables(intElement) = True Then
                                 If frmSystems.ValidNumber(mSystem.init_variables(intElement), strInput5) = False Then
-                                    Exit Sub
+                                    GoTo RestoreFieldValues
                                 Else
                                     TempVariables(intElement) = CDbl(strInput5)
                                 End If
@@ -849,16 +852,19 @@ Partial Public Class frmPlot2
                         ' of the two halves.
                         sngDiameter = CSng(1.0 / Math.Sqrt((sngX - sngX4) ^ 2 + (sngY - sngY4) ^ 2))
                         sngScale = CSng(1.0 / Math.Sqrt((sngX3 - sngX4) ^ 2 + (sngY3 - sngY4) ^ 2))
-                        PG.DrawLine(myPen, sngX4 + sngScale2 * (sngX - sngX4) * sngDiameter, sngY4 + sngScale2 * (sngY - sngY4) * sngDiameter, _
-                                            sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale)
-                        If cboVector.Checked = True Then
-                            Call PlotDot(PG, sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale, MyColor.Brown, 4.0F)
+                        If Not Single.IsInfinity(sngDiameter) And Not Single.IsInfinity(sngScale) Then
+                            PG.DrawLine(myPen, sngX4 + sngScale2 * (sngX - sngX4) * sngDiameter, sngY4 + sngScale2 * (sngY - sngY4) * sngDiameter, _
+                                                sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale)
+                            If cboVector.Checked = True Then
+                                Call PlotDot(PG, sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale, MyColor.Brown, 4.0F)
+                            End If
                         End If
                     End If
                 End If
             Next
         Next
 
+RestoreFieldValues:
         'end of continued plotting
         'reset variables
         For intElement = 0 To 5
@@ -909,10 +915,9 @@ Partial Public Class frmPlot2
     End Sub
 
     ''' <summary>
-    ''' Returns True only when a coordinate is more than five times the size of its bound. Example:
-    ''' with Xmin -2 and Xmax 3, x counts as inside anywhere from -10 to 15. Each bound is taken as
-    ''' an absolute value, so with Xmin 1 the lower limit is -5. A bound of 0 puts any value past 0
-    ''' on that side outside.
+    ''' Returns True only when a coordinate is more than five times the larger bound size of its
+    ''' axis. Example: with Xmin -2 and Xmax 3, x counts as inside anywhere from -15 to 15. Each
+    ''' bound is taken as an absolute value, so with Xmin 0 and Xmax 1 the limits are -5 and 5.
     ''' </summary>
     Public Shared Function OutsideWindow(ByVal x1 As Double, ByVal y1 As Double, ByVal Xmin As Double, _
         ByVal Xmax As Double, ByVal Ymin As Double, ByVal Ymax As Double) As Boolean
@@ -922,10 +927,10 @@ Partial Public Class frmPlot2
 
         Dim LargeFactor As Double = 5.0  'sometimes doing this with large precision digits can give flawed results
         'so increase the n*max factor and the n*min factor.
-        If x1 > LargeFactor * Math.Abs(Xmax) Or x1 < -LargeFactor * Math.Abs(Xmin) Then
+        If x1 > LargeFactor * Math.Max(Math.Abs(Xmax), Math.Abs(Xmin)) Or x1 < -LargeFactor * Math.Max(Math.Abs(Xmax), Math.Abs(Xmin)) Then
             Return True
         End If
-        If y1 > LargeFactor * Math.Abs(Ymax) Or y1 < -LargeFactor * Math.Abs(Ymin) Then
+        If y1 > LargeFactor * Math.Max(Math.Abs(Ymax), Math.Abs(Ymin)) Or y1 < -LargeFactor * Math.Max(Math.Abs(Ymax), Math.Abs(Ymin)) Then
             Return True
         End If
 
@@ -983,6 +988,7 @@ Partial Public Class frmPlot2
             System.Windows.Forms.Application.DoEvents()
             Cursor.Current = Cursors.WaitCursor
 
+            If bmp IsNot Nothing Then bmp.Dispose()
             bmp = CreateScreenshot(captureArea.Form)
 
             ' Types 0 to 5 select BMP, GIF, JPEG, PNG, TIFF and WMF; any other value saves
@@ -1004,6 +1010,7 @@ Partial Public Class frmPlot2
 
             Cursor.Current = Cursors.Arrow
         End If
+        SaveFileDialog.Dispose()
 
 
     End Sub

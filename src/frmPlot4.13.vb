@@ -348,18 +348,17 @@ Partial Public Class frmPlot4
 	End Sub
 
 	''' <summary>
-	''' The bounds scale the size of the limits, not their position. The lower bound is never above
-	''' 0 and the upper bound never below 0. Example: Xmin -2 and Xmax 3 allow -10 to 15, and Xmin 1
-	''' still allows down to -5. With Xmax 0, any positive x is outside. Values exactly on a bound
-	''' count as inside.
+	''' The bounds scale the size of the limits, not their position: both limits of an axis are 5
+	''' times the larger absolute value of its bounds. Example: Xmin -2 and Xmax 3 allow -15 to 15,
+	''' and Xmin 0 with Xmax 1 allows -5 to 5. Values exactly on a limit count as inside.
 	''' </summary>
 	Public Shared Function OutsideWindow(ByVal x1 As Double, ByVal y1 As Double, ByVal Xmin As Double, ByVal Xmax As Double, ByVal Ymin As Double, ByVal Ymax As Double) As Boolean
 		Const BarrierFactor = 5
-		If x1 > BarrierFactor * Math.Abs(Xmax) Or x1 < -BarrierFactor * Math.Abs(Xmin) Then
+		If x1 > BarrierFactor * Math.Max(Math.Abs(Xmax), Math.Abs(Xmin)) Or x1 < -BarrierFactor * Math.Max(Math.Abs(Xmax), Math.Abs(Xmin)) Then
 			OutsideWindow = True
 			Exit Function
 		End If
-		If y1 > BarrierFactor * Math.Abs(Ymax) Or y1 < -BarrierFactor * Math.Abs(Ymin) Then
+		If y1 > BarrierFactor * Math.Max(Math.Abs(Ymax), Math.Abs(Ymin)) Or y1 < -BarrierFactor * Math.Max(Math.Abs(Ymax), Math.Abs(Ymin)) Then
 			OutsideWindow = True
 			Exit Function
 		End If
