@@ -35,6 +35,9 @@ Partial Public Class frmPlot4
         Dim new_pbmp2 As Bitmap
         Dim new_pbmp3 As Bitmap
         Dim new_pbmp4 As Bitmap
+        If mintPlotWidth * mintPlotHeight = 0 Then
+            Exit Sub
+        End If
         new_pbmp1 = New Bitmap(mintPlotWidth, mintPlotHeight)
         new_pbmp2 = New Bitmap(mintPlotWidth, mintPlotHeight)
         new_pbmp3 = New Bitmap(mintPlotWidth, mintPlotHeight)
@@ -219,6 +222,10 @@ Partial Public Class frmPlot4
         ' Clear stops after the axes and labels are drawn, which leaves each panel with only its
         ' axes.
         If plot_which = PlotType.Clear Then
+            myG1.Dispose()
+            myG2.Dispose()
+            myG3.Dispose()
+            myG4.Dispose()
             Exit Sub
         End If
 
@@ -343,6 +350,11 @@ Partial Public Class frmPlot4
                 MsgBox("Sorry, that calculation generated a problem." + Chr(13) + ex.Message)
             End If
 
+        Finally
+            myG1.Dispose()
+            myG2.Dispose()
+            myG3.Dispose()
+            myG4.Dispose()
         End Try
     End Sub
 
@@ -370,31 +382,47 @@ Partial Public Class frmPlot4
         If blnAsk = blnInPlot1 Then
             new_bmp1 = New Bitmap(mintPlotWidth, mintPlotHeight)
             myG1 = pboPlot1.CreateGraphics()
+            myG1.Dispose()
+            new_bmp1.Dispose()
 
             new_bmp1 = New Bitmap(mintPlotWidth, mintPlotHeight)
             pboPlot1.Image = new_bmp1
             myG1 = Graphics.FromImage(new_bmp1)
+            myG1.Dispose()
+            If mPbmp1 IsNot Nothing Then mPbmp1.Dispose()
             mPbmp1 = new_bmp1
         ElseIf blnAsk = blnInPlot2 Then
             new_bmp2 = New Bitmap(mintPlotWidth, mintPlotHeight)
             myG2 = pboPlot2.CreateGraphics()
+            myG2.Dispose()
+            new_bmp2.Dispose()
             new_bmp2 = New Bitmap(mintPlotWidth, mintPlotHeight)
             pboPlot2.Image = new_bmp2
             myG2 = Graphics.FromImage(new_bmp2)
+            myG2.Dispose()
+            If mPbmp2 IsNot Nothing Then mPbmp2.Dispose()
             mPbmp2 = new_bmp2
         ElseIf blnAsk = blnInPlot3 Then
             new_bmp3 = New Bitmap(mintPlotWidth, mintPlotHeight)
             myG3 = pboPlot3.CreateGraphics()
+            myG3.Dispose()
+            new_bmp3.Dispose()
             new_bmp3 = New Bitmap(mintPlotWidth, mintPlotHeight)
             pboPlot3.Image = new_bmp3
             myG3 = Graphics.FromImage(new_bmp3)
+            myG3.Dispose()
+            If mPbmp3 IsNot Nothing Then mPbmp3.Dispose()
             mPbmp3 = new_bmp3
         ElseIf blnAsk = blnInPlot4 Then
             new_bmp4 = New Bitmap(mintPlotWidth, mintPlotHeight)
             myG4 = pboPlot4.CreateGraphics()
+            myG4.Dispose()
+            new_bmp4.Dispose()
             new_bmp4 = New Bitmap(mintPlotWidth, mintPlotHeight)
             pboPlot4.Image = new_bmp4
             myG4 = Graphics.FromImage(new_bmp4)
+            myG4.Dispose()
+            If mPbmp4 IsNot Nothing Then mPbmp4.Dispose()
             mPbmp4 = new_bmp4
         Else
             MsgBox("Problem in Clear Graphics")
