@@ -685,7 +685,7 @@ Partial Public Class frmPlot4
 				mSystem.init_variables(5) = strPlotYMouse
 		End Select
 		
-		If Not frmSystems.ValidNumber(mSystem.t_start, strXValue) Then Exit Sub
+		If Not frmSystems.ValidNumber(mSystem.t_start, strXValue) Then GoTo RestoreValues
 		dblStartTime = CDbl(strXValue)
 		SetSomeParameterValues()
 		
@@ -697,7 +697,7 @@ Partial Public Class frmPlot4
 				mEquation(j).SetVariable("t", dblStartTime)
 				For i = 0 To 5
 					If mSystem.variables(i) = True Then
-						If Not frmSystems.ValidNumber(mSystem.init_variables(i), strXValue) Then Exit Sub
+						If Not frmSystems.ValidNumber(mSystem.init_variables(i), strXValue) Then GoTo RestoreValues
 						u(i) = CDbl(strXValue)
 						strVariableName = frmNumerics.ConvertIndexToVariableName(i)
 						'UPGRADE_WARNING: Couldn't resolve default property of object mEquation().SetVariable(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -753,17 +753,20 @@ Partial Public Class frmPlot4
 				' 400 with 10 arrows gives 0.5*400/10 - 2 = 18.
 				sngUnitVectorLength = CSng((0.5 * mintPlotWidth / System.Math.Min(MAX_ARROWS1, MAX_ARROWS2)) - 2)
 				ConvertWorldToPixels(CSng(sngRelativeXCenter), CSng(sngRelativeYCenter), sngXCenter, sngYCenter, dblXViewMin, dblXViewMax, dblYViewMin, dblYViewMax)
-				'unit vector
-				sngRelativeXOld = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXOld - sngXCenter, 2) + System.Math.Pow(sngYOld - sngYCenter, 2)))
-				sngRelativeYNew = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXNew - sngXCenter, 2) + System.Math.Pow(sngYNew - sngYCenter, 2)))
-				'draw with old colors, anything with this color is unaffected by a change in colors
-				PG.DrawLine(myPen, sngXCenter + (sngUnitVectorLength * (sngXOld - sngXCenter) * sngRelativeXOld), sngYCenter + (sngUnitVectorLength * (sngYOld - sngYCenter) * sngRelativeXOld), sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew))
-				If cboVector.Checked = True Then
-					PlotDot(PG, sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew), MyColor.Brown, 4)
+				If (sngXOld <> sngXCenter Or sngYOld <> sngYCenter) And (sngXNew <> sngXCenter Or sngYNew <> sngYCenter) Then
+					'unit vector
+					sngRelativeXOld = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXOld - sngXCenter, 2) + System.Math.Pow(sngYOld - sngYCenter, 2)))
+					sngRelativeYNew = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXNew - sngXCenter, 2) + System.Math.Pow(sngYNew - sngYCenter, 2)))
+					'draw with old colors, anything with this color is unaffected by a change in colors
+					PG.DrawLine(myPen, sngXCenter + (sngUnitVectorLength * (sngXOld - sngXCenter) * sngRelativeXOld), sngYCenter + (sngUnitVectorLength * (sngYOld - sngYCenter) * sngRelativeXOld), sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew))
+					If cboVector.Checked = True Then
+						PlotDot(PG, sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew), MyColor.Brown, 4)
+					End If
 				End If
 			End If
 		End If
 		
+RestoreValues:
 		'put v back
 		For i = 0 To 5
 			If mSystem.variables(i) = True Then
