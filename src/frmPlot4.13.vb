@@ -123,7 +123,7 @@ Partial Public Class frmPlot4
 		End If
 
 		'Select the initial point for the vector field.
-		For i = 1 To nX + 2
+		For i = 1 To nX + 1
 			xValue = XMinStart + (2 * i - 2) * stepX
 			Select Case IndependentVariableStart
 				Case "t"
@@ -162,7 +162,7 @@ Partial Public Class frmPlot4
 						mSystem.init_variables(5) = yValue.ToString("F15")
 				End Select
 				If Not frmSystems.ValidNumber(mSystem.t_start, value) Then
-					Exit Sub
+					GoTo RestoreStart
 				End If
 				t = CDbl(value)
 				SetSomeParameterValues()
@@ -176,7 +176,7 @@ Partial Public Class frmPlot4
 							'not selected, it is because IT NOT USED.  
 							If mSystem.variables(index) = True Then
 								If Not frmSystems.ValidNumber(mSystem.init_variables(index), value) Then
-									Exit Sub
+									GoTo RestoreStart
 								End If
 								valarray(index) = CDbl(value)
 								variable = frmNumerics.ConvertIndexToVariableName(index)
@@ -230,6 +230,8 @@ Partial Public Class frmPlot4
 						LengthOfBar = 0.5 * mintPlotWidth / Math.Min(nX, nY) - 2
 						NVectorX = 1 / Math.Sqrt((Xstep - Nxbar) ^ 2 + (YStep - Nybar) ^ 2)
 						NVectorY = 1 / Math.Sqrt((Xbar2 - Nxbar) ^ 2 + (Ybar2 - Nybar) ^ 2)
+						' At a rest point both ends fall on the grid point and there is no direction to draw.
+						If Single.IsInfinity(NVectorX) Or Single.IsInfinity(NVectorY) Then Continue For
 						PG.DrawLine(myPen, Nxbar + LengthOfBar * (Xstep - Nxbar) * NVectorX, Nybar + LengthOfBar * (YStep - Nybar) * NVectorX, Nxbar + LengthOfBar * (Xbar2 - Nxbar) * NVectorY, Nybar + LengthOfBar * (Ybar2 - Nybar) * NVectorY)
 						If cboVector.Checked Then
 							PlotDot(PG, Nxbar + LengthOfBar * (Xbar2 - Nxbar) * NVectorY, Nybar + LengthOfBar * (Ybar2 - Nybar) * NVectorY, MyColor.Brown, 4.0!)
@@ -238,6 +240,7 @@ Partial Public Class frmPlot4
 				End If
 			Next
 		Next i
+RestoreStart:
 		'Restore equation variables to original values.
 		For k = 0 To 5
 			If mSystem.variables(k) = True Then
