@@ -402,8 +402,15 @@ Partial Public Class frmPlot4
 
         ' Plots 2 and 4 sit in the bottom panel, so a 2 pixel line at y = 1 marks the boundary
         ' with the top row. ShowAll clears only plots 2 to 4 before drawing it.
-        G2.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 2), 0, 1, mintPlotWidth, 1)
-        G4.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 2), 0, 1, mintPlotWidth, 1)
+        Using penBorder As New System.Drawing.Pen(System.Drawing.Color.Black, 2)
+            G2.DrawLine(penBorder, 0, 1, mintPlotWidth, 1)
+            G4.DrawLine(penBorder, 0, 1, mintPlotWidth, 1)
+        End Using
+
+        G1.Dispose()
+        G2.Dispose()
+        G3.Dispose()
+        G4.Dispose()
 
     End Sub
     Private Sub AddLabels(ByVal G1 As Graphics, ByVal G2 As Graphics, ByVal G3 As Graphics, ByVal G4 As Graphics)
