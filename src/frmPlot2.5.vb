@@ -160,10 +160,9 @@ Partial Public Class frmPlot2
         cboDependentVariable1.SelectedIndex = 1
         cboIndependentVariable1.SelectedIndex = 0
 
-        ' Index 0 of every list is "t", so each plot defaults to a variable against t. Index 2
-        ' needs at least two used variables, otherwise setting SelectedIndex throws
-        ' ArgumentOutOfRangeException.
-        cboDependentVariable2.SelectedIndex = 2
+        ' Index 0 of every list is "t", so each plot defaults to a variable against t. With one
+        ' used variable there is no index 2, and plot 2 shows that variable too.
+        cboDependentVariable2.SelectedIndex = Math.Min(2, cboDependentVariable2.Items.Count - 1)
         cboIndependentVariable2.SelectedIndex = 0
 
         ' FINALLY SET UP THE PARAMETERS ##########################################

@@ -160,11 +160,11 @@ Partial Public Class frmPlot4
         '
         ' Default window values
         '
-        cboDependentVariable1.SelectedIndex = 2
+        cboDependentVariable1.SelectedIndex = Math.Min(2, cboDependentVariable1.Items.Count - 1)
         cboIndependentVariable1.SelectedIndex = 1
         cboDependentVariable2.SelectedIndex = 0
         cboIndependentVariable2.SelectedIndex = 1
-        cboDependentVariable3.SelectedIndex = 2
+        cboDependentVariable3.SelectedIndex = Math.Min(2, cboDependentVariable3.Items.Count - 1)
         cboIndependentVariable3.SelectedIndex = 0
         cboDependentVariable4.SelectedIndex = 1
         cboIndependentVariable4.SelectedIndex = 0
@@ -565,7 +565,8 @@ Partial Public Class frmPlot4
 
     ''' <summary>
     ''' This takes the last saved window for the one flagged plot from its stack and applies it.
-    ''' Only that plot is redrawn.
+    ''' That plot is redrawn, and the others that share a variable with it are cleared, as after a
+    ''' zoom.
     ''' </summary>
     Private Sub UndoZoom(ByVal blnInPlot1 As Boolean, ByVal blnInPlot2 As Boolean, _
     ByVal blnInPlot3 As Boolean, ByVal blnInPlot4 As Boolean)
@@ -596,12 +597,10 @@ Partial Public Class frmPlot4
         'Plot
         '
 
-        ClearGraphics(True, False, False, False)
-        ClearGraphics(False, True, False, False)
-        ClearGraphics(False, False, True, False)
-        ClearGraphics(False, False, False, True)
+        ClearGraphics(blnInPlot1, blnInPlot2, blnInPlot3, blnInPlot4)
 
         Plot(PlotType.Clear, blnInPlot1, blnInPlot2, blnInPlot3, blnInPlot4)
+        ClearOtherGraphics(blnInPlot1, blnInPlot2, blnInPlot3, blnInPlot4)
 
     End Sub
 
