@@ -314,7 +314,7 @@ Partial Public Class frmPlot4
 
     End Function
 
-    Public Shared Sub MakeNumberPretty(ByVal strX As String)
+    Public Shared Sub MakeNumberPretty(ByRef strX As String)
         strX = CDbl(strX).ToString
 
     End Sub
