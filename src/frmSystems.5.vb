@@ -4,9 +4,9 @@ Partial Public Class frmSystems
     Inherits System.Windows.Forms.Form
 
     Private Function DLLsMissing() As Boolean
-        ' A relative name is resolved against the current working directory, which is not
-        ' necessarily the folder holding the executable.
-        If Not File.Exists("spb.dll") Then
+        ' The library is looked for in the folder holding the executable, not in the current
+        ' working directory.
+        If Not File.Exists(Path.Combine(System.Windows.Forms.Application.StartupPath, "spb.dll")) Then
             MsgBox("Systems is unable to run because the file 'spb.dll' " & _
                "is missing. It should be in the same folder as Systems.exe.", _
                vbCritical)
@@ -984,8 +984,9 @@ Partial Public Class frmSystems
 
     Private Sub mnuHelpAbout_Click(ByVal sender As Object, _
        ByVal e As System.EventArgs) Handles mnuHelpAbout.Click
-        Dim pnlAbout As New frmAbout
-        pnlAbout.ShowDialog(Me)
+        Using pnlAbout As New frmAbout
+            pnlAbout.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub mnuEuler_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu1.Click, mnu2.Click, mnu4.Click

@@ -6,7 +6,9 @@ cd "$(dirname "$0")/.."
 root=$PWD
 dotnet build tests/Systems.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly
 out=tests/bin/Release/net48
-runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+# The runner is copied beside the program, so that the program's own folder, where it looks for
+# spb.dll, is the test process's start folder, as it is when Systems.exe runs.
+cp -n "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.* "$out"
 displayfile=$(mktemp)
 # A home of its own for each run, so that nothing Mono remembered (such as the file dialogs' last
 # folder in ~/.mono/mwf_config) reaches the tests.
@@ -16,7 +18,7 @@ xvfb=$!
 trap 'kill $xvfb 2>/dev/null; rm -rf "$displayfile" "$testhome"' EXIT
 for i in $(seq 50); do [ -s "$displayfile" ] && break; sleep 0.1; done
 rm -f "$out/results.xml"
-(cd "$out" && HOME="$testhome" PATH="$root/stubs:$PATH" DISPLAY=":$(cat "$displayfile")" MONO_IOMAP=all mono "$runner" Systems.Tests.dll -parallel none -noappdomain -xml results.xml "$@") || true
+(cd "$out" && HOME="$testhome" PATH="$root/stubs:$PATH" DISPLAY=":$(cat "$displayfile")" MONO_IOMAP=all mono xunit.console.exe Systems.Tests.dll -parallel none -noappdomain -xml results.xml "$@") || true
 python3 - "$out/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:
