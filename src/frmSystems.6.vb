@@ -150,6 +150,7 @@ Partial Public Class frmSystems
         ' Accept still enabled means edited equations have not been taken in yet, so they go
         ' through UpdateData before the checks below.
         If btnAccept.Enabled = True Then UpdateData()
+        If btnAccept.Enabled = True Then Exit Sub
         If Not EveryThingInOrderToUse() Then Exit Sub
 
         Select Case btnName
