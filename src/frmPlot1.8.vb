@@ -787,7 +787,8 @@ Partial Public Class frmPlot1
         'Purpose: If so, display message, return true
         If Not mExpression.SetEquation(txtText.Text) Then
             ShowMessage(mExpression.GetErrorMessage)
-            Return False
+            txtText.Focus()
+            Return True
         End If
 
         strTest = (mExpression.GetUsedVariables)

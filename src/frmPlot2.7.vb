@@ -103,11 +103,12 @@ Partial Public Class frmPlot2
     End Function
 
     Private Function SExists(ByVal txtText As System.Windows.Forms.TextBox, ByRef strTest As String) As Boolean
-        ' If parsing fails, the error is shown and False is returned, so the caller carries on as
-        ' if no 's' were present.
+        ' If parsing fails, the error is shown and True is returned, so the caller stops as it does
+        ' for an 's'.
         If mExpression.SetEquation(txtText.Text) = False Then
             ShowMessage(mExpression.GetErrorMessage)
-            Return False 'no s-values!
+            txtText.Focus()
+            Return True
         Else
             strTest = mExpression.GetUsedVariables
             If strTest.IndexOf("s", 0) = -1 Then

@@ -553,10 +553,11 @@ Partial Public Class frmPlot4
 
     Private Function SExists(ByVal txtText As TextBox, ByRef strTest As String) As Boolean
         ' This overload parses the expression itself. A parse error shows the parser's message and
-        ' returns False, so the caller does not stop.
+        ' returns True, so the caller stops.
         If Not mExpression.SetEquation(txtText.Text) Then
             ShowMessage(mExpression.GetErrorMessage())
-            Return False
+            txtText.Focus()
+            Return True
         End If
 
         strTest = mExpression.GetUsedVariables()

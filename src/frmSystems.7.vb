@@ -476,7 +476,8 @@ Partial Public Class frmSystems
         'in other words, disallow it
         If Not mExpression.SetEquation(txtText.Text) Then
             ShowMessage(mExpression.GetErrorMessage)
-            Return False
+            txtText.Focus()
+            Return True
         End If
 
         strTest = mExpression.GetUsedVariables
