@@ -519,6 +519,8 @@ Partial Public Class frmSystems
         my_graphics = Graphics.FromImage(my_bitmap)
         text_size = my_graphics.MeasureString(dataText, _
              dataFont).ToSize()
+        my_graphics.Dispose()
+        my_bitmap.Dispose()
         Return text_size.Width
     End Function
     Private Sub ShowMessage(ByVal Message As String)
@@ -602,6 +604,7 @@ Partial Public Class frmSystems
             ' empty file and a blank first line both hide the menu item.
             If strLine = Nothing Then
                 mnuWebpage.Visible = False
+                stwWebPageFile.Close()
             Else
                 strLine = RemoveQuotes(strLine)
                 If Not CheckExpression.CheckURL(strLine) Then
@@ -610,6 +613,7 @@ Partial Public Class frmSystems
                            "Thus the menu item, Webpage, will be disabled, but all " & _
                            "other options are available.", _
                            MsgBoxStyle.Information, Nothing)
+                    stwWebPageFile.Close()
                 Else
                     mstrWebpage = strLine
                     strLine = stwWebPageFile.ReadLine
