@@ -29,13 +29,13 @@ Partial Friend Class myMsgBox
    ''' These settings are read by each Show and reset to defaults in OnClosed, so a value set before
    ''' one call affects only that dialog.
    ''' </summary>
-   Public Shared InitialLocation As Point
+   Public Shared InitialLocation As New Point(-1, -1)
    Public Shared CenterOnOwner As Boolean
    Public Shared ClientBackColor As Color
    Public Shared ClientForeColor As Color
-   Public Shared ButtonFlatStyle As FlatStyle
+   Public Shared ButtonFlatStyle As FlatStyle = FlatStyle.Standard
    Public Shared BlinkText As Boolean
-   Public Shared BlinkInterval As Integer
+   Public Shared BlinkInterval As Integer = 1000
    Public Shared ButtonColor As Color
    Public Shared TextFont As Font
 #End Region
@@ -60,7 +60,13 @@ Partial Friend Class myMsgBox
       If BlinkText = True Then _Instance.tmrBlinkText.Enabled = True
       Position()
       Beep()
-      Return _Instance.ShowDialog
+      Dim dlg As myMsgBox = _Instance
+      Dim textFontSet As Boolean = Not IsNothing(TextFont)
+      Dim result As DialogResult = dlg.ShowDialog
+      Dim labelFont As Font = dlg.lblText.Font
+      dlg.Dispose()
+      If textFontSet Then labelFont.Dispose()
+      Return result
    End Function
    ''' <summary>
    ''' Every public overload ends here, each storing its own arguments and calling the next shorter
@@ -101,7 +107,7 @@ Partial Friend Class myMsgBox
    Public Shared Function Show(ByVal owner As IWin32Window, ByVal text As String) As DialogResult
       'Here we assign the incoming arguments to the appropriate class-level variables for storage and display (or processing)
       _owner = owner
-      _Instance.Owner = owner
+      _Instance.Owner = TryCast(owner, Form)
       'Here we display the message box with the properties just assigned
       Return Show(text)
    End Function
@@ -114,7 +120,7 @@ Partial Friend Class myMsgBox
    Public Shared Function Show(ByVal owner As IWin32Window, ByVal text As String, ByVal caption As String) As DialogResult
       'Here we assign the incoming arguments to the appropriate class-level variables for storage and display (or processing)
       _owner = owner
-      _Instance.Owner = owner
+      _Instance.Owner = TryCast(owner, Form)
       'Here we display the message box with the properties just assigned
       Return Show(text, caption)
    End Function
@@ -128,7 +134,7 @@ Partial Friend Class myMsgBox
    Public Shared Function Show(ByVal owner As IWin32Window, ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons) As DialogResult
       'Here we assign the incoming arguments to the appropriate class-level variables for storage and display (or processing)
       _owner = owner
-      _Instance.Owner = owner
+      _Instance.Owner = TryCast(owner, Form)
       'Here we display the message box with the properties just assigned
       Return Show(text, caption, buttons)
    End Function
@@ -194,7 +200,7 @@ Partial Friend Class myMsgBox
    Public Shared Function Show(ByVal owner As IWin32Window, ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon, ByVal defaultButton As MessageBoxDefaultButton) As DialogResult
       'Here we assign the incoming arguments to the appropriate class-level variables for storage and display (or processing)
       _owner = owner
-      _Instance.Owner = owner
+      _Instance.Owner = TryCast(owner, Form)
       'Here we display the message box with the properties just assigned
       Return Show(text, caption, buttons, icon, defaultButton)
    End Function
@@ -211,7 +217,7 @@ Partial Friend Class myMsgBox
    Public Shared Function Show(ByVal owner As IWin32Window, ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon, ByVal defaultButton As MessageBoxDefaultButton, ByVal options As MessageBoxOptions) As DialogResult
       'Here we assign the incoming arguments to the appropriate class-level variables for storage and display (or processing)
       _owner = owner
-      _Instance.Owner = owner
+      _Instance.Owner = TryCast(owner, Form)
       'Here we display the message box with the properties just assigned
       Return Show(text, caption, buttons, icon, defaultButton, options)
    End Function
@@ -269,6 +275,8 @@ Partial Friend Class myMsgBox
    End Sub
    Protected Overrides Sub OnClosed(ByVal e As EventArgs)
       MyBase.OnClosed(e)
+      Dim closedButtons As MessageBoxButtons = _buttons
+      If Not IsNothing(_displayIcon) Then _displayIcon.Dispose()
       _displayIcon = Nothing
       _owner = Nothing
       _text = ""
@@ -291,7 +299,7 @@ Partial Friend Class myMsgBox
       Dim item As New Color
       ButtonColor = CType(item, Color)
       TextFont = Nothing
-      Select Case _buttons
+      Select Case closedButtons
          Case MessageBoxButtons.AbortRetryIgnore
             RemoveHandler btn1.Click, AddressOf AbortButton_Clicked
             RemoveHandler btn2.Click, AddressOf RetryButton_Clicked
@@ -383,7 +391,7 @@ Partial Friend Class myMsgBox
          With Panel1
             .Height += CInt(offset)
          End With
-         Me.Height += CInt(offset)
+         Me.Height = lblText.Height + 85
          ' Overflowing text is always left-aligned, overriding the choice made in Show(text).
          lblText.TextAlign = ContentAlignment.MiddleLeft
       End If
