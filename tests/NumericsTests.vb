@@ -54,6 +54,22 @@ Public Class NumericsTests
                End Sub)
     End Sub
 
+    <Theory>
+    <InlineData("Euler")>
+    <InlineData("Heun")>
+    <InlineData("RK4")>
+    Public Sub TableWithMoreStepsThanAnIntegerHoldsStopsAtTheCap(ByVal method As String)
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.Accept("y", "-x", "1", "0", "30000")
+                   frm.txtS.Text = "0.00001"
+                   Main.Click(frm, "Numerical")
+                   Dim numerics As frmNumerics = DirectCast(frmNumerics.mfrm, frmNumerics)
+                   Compute(frm, If(method = "Euler", numerics.rbtEuler, If(method = "Heun", numerics.rbtHeun, numerics.rbtRK4)), numerics.rbtTableOfValues)
+                   Assert.Contains("The maximum number of calculations, 5000, has been exceeded." & vbCr & "Calculations will stop when t = 0.05", Ui.Dialogs)
+                   Assert.Equal(5000, frmNumerics.mtable_global_number_of_steps)
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub StepTypedAsAnExpressionWorksInResultAndComparison()
         Ui.Run(Sub()

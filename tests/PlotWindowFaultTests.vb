@@ -170,4 +170,52 @@ Public Class PlotWindowFaultTests
                    Assert.True(Main.BluePixels(DirectCast(last.Image, Bitmap)) > 100)
                End Sub)
     End Sub
+
+    <Theory>
+    <InlineData(2)>
+    <InlineData(4)>
+    Public Sub UndoInOneGraphKeepsTheCurvesOfAGraphWithOtherVariables(ByVal window As Integer)
+        Ui.Run(Sub()
+                   Dim frm As frmSystems = Main.StartMain()
+                   frm.txtZDot.Text = "-z"
+                   frm.txtZ.Text = "8"
+                   frm.txtXDot.Text = "y"
+                   frm.txtYDot.Text = "-x"
+                   frm.txtX.Text = "1"
+                   frm.txtT1.Text = "10"
+                   frm.btnAccept.PerformClick()
+                   Dim plot As Form = Main.OpenPlot(frm, window)
+                   ' Graph 2 shows the two variables that graph 1 doesn't.
+                   Dim shown() As Object = {DirectCast(Box(plot, "cboDependentVariable1"), ComboBox).SelectedItem, DirectCast(Box(plot, "cboIndependentVariable1"), ComboBox).SelectedItem}
+                   Dim others() As String = {"t", "x", "y", "z"}.Where(Function(v) Not shown.Contains(v)).ToArray()
+                   DirectCast(Box(plot, "cboDependentVariable2"), ComboBox).SelectedItem = others(1)
+                   DirectCast(Box(plot, "cboIndependentVariable2"), ComboBox).SelectedItem = others(0)
+                   Dim other As PictureBox = DirectCast(Box(plot, "pboPlot2"), PictureBox)
+                   Raise(Box(plot, "pboPlot1"), "OnMouseEnter", EventArgs.Empty)
+                   If window = 2 Then DirectCast(plot, frmPlot2).mnuZoomIn.PerformClick() Else DirectCast(plot, frmPlot4).mnuZoomIn.PerformClick()
+                   Main.Click(plot, "Plot")
+                   Dim curve As Integer = Main.BluePixels(DirectCast(other.Image, Bitmap))
+                   Assert.True(curve > 20, curve.ToString)
+                   If window = 2 Then DirectCast(plot, frmPlot2).mnuUndo.PerformClick() Else DirectCast(plot, frmPlot4).mnuUndo.PerformClick()
+                   ' Graph 1's redraw may paint axes over part of the curve, but the curve stays.
+                   Assert.True(Main.BluePixels(DirectCast(other.Image, Bitmap)) > curve \ 2)
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(1, "pboPlot")>
+    <InlineData(2, "pboPlot1")>
+    <InlineData(4, "pboPlot4")>
+    Public Sub CurveThatDipsBelowALowerLimitOf0ComesBack(ByVal window As Integer, ByVal graph As String)
+        Ui.Run(Sub()
+                   Dim plot As Form = Main.OpenPlot(Main.Accept("y", "-x", "0", "1", "10"), window)
+                   Box(plot, "txtXMin").Text = "0"
+                   Box(plot, "txtXMax").Text = "2"
+                   Main.Click(plot, "Accept")
+                   Main.Click(plot, "Plot")
+                   ' x = sin t is back above 0 from t = 2 pi to 3 pi, the right third of the graph.
+                   Dim bmp As Bitmap = DirectCast(DirectCast(Box(plot, graph), PictureBox).Image, Bitmap)
+                   Assert.True(Main.BluePixels(bmp.Clone(New Rectangle(bmp.Width * 2 \ 3, 0, bmp.Width \ 4, bmp.Height), bmp.PixelFormat)) > 20)
+               End Sub)
+    End Sub
 End Class

@@ -11,4 +11,19 @@ Public Class StartTests
                    Assert.Empty(Ui.Dialogs)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub MainWindowStartsFromAnotherFolder()
+        Dim folder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.GetTempPath()
+        Try
+            Ui.Run(Sub()
+                       Dim frm As frmSystems = Main.StartMain()
+                       Assert.True(frm.Visible)
+                       Assert.Empty(Ui.Dialogs)
+                   End Sub)
+        Finally
+            Environment.CurrentDirectory = folder
+        End Try
+    End Sub
 End Class
