@@ -51,7 +51,7 @@ Public Class frmFontSize
         DialogResult = DialogResult.Cancel
     End Sub
 	
-	Private Sub frmPrint_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmFontSize_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' The items are strings, so only a stored size whose text matches an item exactly, as 12
 		' gives "12", selects an entry.
 		cboFontSize.SelectedItem = frmSystems.msngFontSize.ToString

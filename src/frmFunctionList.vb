@@ -65,7 +65,7 @@ Public Class frmFunctionList
     ''' <summary>
     ''' Despite its name, this handles DoubleClick, not SelectedIndexChanged.
     ''' </summary>
-    Private Sub lstListFunctions_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstListFunctions.DoubleClick
+    Private Sub lstListFunctions_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstListFunctions.DoubleClick
         InsertSelectedFunction()
 
     End Sub
@@ -89,7 +89,7 @@ Public Class frmFunctionList
     ''' Dispatches on the menu item's Text, so the captions "Cut" and "Help" set in the designer
     ''' must match these cases exactly. A renamed caption falls through to Case Else.
     ''' </summary>
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelect.Click, mnuHelp.Click
+    Private Sub mnuSelectOrHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelect.Click, mnuHelp.Click
         Dim mnuMenu As MenuItem
         Dim strCaption As String
         mnuMenu = CType(sender, MenuItem)
@@ -108,7 +108,7 @@ Public Class frmFunctionList
         End Select
     End Sub
 
-    Private Sub lstListFunctions_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstListFunctions.SelectedIndexChanged
+    Private Sub lstListFunctions_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstListFunctions.SelectedIndexChanged
         Dim Item As MyFunctions
         Dim strFunctionName As String
         Dim strToolTip As String

@@ -14,7 +14,7 @@ Public Class frmHeun
         Me.Close()
     End Sub
 
-    Private Sub frmNewton_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmHeun_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         frmNumerics.mblnfrmHeunExists = True
         ' This shared reference lets other forms reach this table. It is set on load.
         mlvwTable = lvwTable

@@ -579,10 +579,10 @@ Partial Public Class frmNumerics
         End If
         MsgBox(txt)
     End Sub
-    Public Shared Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowODEs.Click
+    Public Shared Sub btnShowODEs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowODEs.Click
         ShowODEs()
     End Sub
-    Private Sub btnShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFocus.Click
+    Private Sub btnFocus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFocus.Click
         '###############################################################################################################################
         'This subroutine restores the main form and puts the focus on the first variable in use.
         '###############################################################################################################################
@@ -709,7 +709,7 @@ Partial Public Class frmNumerics
     ''' This handles LostFocus, so the step size is checked when the box is left, not on every
     ''' keystroke.
     ''' </summary>
-    Private Sub txtS_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtS.LostFocus
+    Private Sub txtS_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtS.LostFocus
         'Checks values of step size.
         frmSystems.StepSizeHasValue(txtS)
     End Sub

@@ -663,7 +663,7 @@ RestoreValues:
         txtT1.Text = strMax
     End Sub
 
-    Private Sub mnuMultipleSolutionsV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultipleSolutions.Click
+    Private Sub mnuMultipleSolutions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultipleSolutions.Click
         MultipleSolutions_Click()
     End Sub
     Private Sub MultipleSolutionsV()

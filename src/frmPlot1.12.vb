@@ -503,7 +503,7 @@ Partial Public Class frmPlot1
     ''' Moves the window so the last mouse position becomes its centre while keeping its width and
     ''' height. The old bounds are pushed first so Undo can return to them.
     ''' </summary>
-    Private Sub mnuCenterWindow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCenterScreen.Click
+    Private Sub mnuCenterScreen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCenterScreen.Click
         Dim intDecimalPlaces As Integer
         Dim dblxDiff, dblyDiff As Double
         Dim sngXMouseCoordinate, sngYMouseCoordinate As Single

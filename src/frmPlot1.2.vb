@@ -13,7 +13,7 @@ Partial Public Class frmPlot1
 	Inherits System.Windows.Forms.Form
 
     'Tooltips
-    Dim _DemoPictureBoxToolTip As New ToolTip()
+    Dim _PlotToolTip As New ToolTip()
 
     ''' <summary>
     ''' The four bounds sit on separate stacks, so each zoom step has to push all four together and

@@ -51,25 +51,25 @@ Partial Public Class frmPlot1
         End If
 
         ' This placeholder is replaced on the first mouse move over the plot.
-        _DemoPictureBoxToolTip.SetToolTip(pboPlot, "New")
+        _PlotToolTip.SetToolTip(pboPlot, "New")
 
         mPbmp = New Bitmap(pboPlot.Width, pboPlot.Height)
 
         mcboDecimals = cboDecimals
 
         'This sets the delay before tooltip is displayed
-        _DemoPictureBoxToolTip.AutoPopDelay = 500
+        _PlotToolTip.AutoPopDelay = 500
 
         'This sets the delay before mouse moved is fired
-        _DemoPictureBoxToolTip.InitialDelay = 100
+        _PlotToolTip.InitialDelay = 100
 
         'This displays the tooltip as soon as it receives focus
-        _DemoPictureBoxToolTip.ReshowDelay = 0
+        _PlotToolTip.ReshowDelay = 0
 
         'This displays the tooltip even though the form is showing
         'but the reason it is needed is so that the tooltip "disappears"
         'when the form is moved - otherwise, it becomes an annoyance
-        _DemoPictureBoxToolTip.ShowAlways = True
+        _PlotToolTip.ShowAlways = True
 
         global_show_coordinates = True
 
@@ -519,10 +519,10 @@ Partial Public Class frmPlot1
 
         If global_show_coordinates = False Then
             ' An empty string suppresses the tooltip while coordinates are off.
-            Me._DemoPictureBoxToolTip.SetToolTip(Me.pboPlot, "")
+            Me._PlotToolTip.SetToolTip(Me.pboPlot, "")
         Else
             ' Chr(13) puts the hint on its own line under the coordinates.
-            Me._DemoPictureBoxToolTip.SetToolTip(Me.pboPlot, _
+            Me._PlotToolTip.SetToolTip(Me.pboPlot, _
             "(" & strXCoord & ", " & strYCoord & _
             ")" & Chr(13) & "Click to make this point the center of the plotting window.")
         End If

@@ -403,7 +403,7 @@ Partial Public Class frmPlot2
 
 #Region " Plot Multiple Solutions "
 
-    Private Sub mnuMultipleSolutionsV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultipleSolutions.Click
+    Private Sub mnuMultipleSolutions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultipleSolutions.Click
         MultipleSolutions_Click(mblnInPlot1, mblnInPlot2)
     End Sub
     ''' <summary>

@@ -260,7 +260,7 @@ Partial Public Class frmPlot2
 
 #Region " Window "
 
-    Private Sub mnuCenterWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCenterScreen.Click
+    Private Sub mnuCenterScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCenterScreen.Click
         Translate(mblnInPlot1, mblnInPlot2)
     End Sub
 

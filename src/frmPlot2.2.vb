@@ -52,7 +52,7 @@ Partial Public Class frmPlot2
 #Region "Component Declarations"
 #End Region
 
-    Dim _DemoPictureBoxToolTip As ToolTip = New ToolTip
+    Dim _PlotToolTip As ToolTip = New ToolTip
 
     '
     ' State holders for zoom in/back operations

@@ -9,7 +9,7 @@ Partial Public Class frmPlot2
     ''' order matters: parsers, then equations, window sizes, systems and textboxes, then the
     ''' snapshot of the initial state.
     ''' </summary>
-    Private Sub frmPlot1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPlot2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim frmloop As Integer
 
         mfrm = Me
@@ -54,17 +54,17 @@ Partial Public Class frmPlot2
         mintPlotWidth = pnlMain.Width
 
         'prepare the tooltip
-        _DemoPictureBoxToolTip.SetToolTip(pboPlot1, "New")
+        _PlotToolTip.SetToolTip(pboPlot1, "New")
 
         'set up the bitmaps
         mPbmp1 = New Bitmap(pboPlot1.Width, pboPlot2.Height)
         mPbmp2 = New Bitmap(pboPlot1.Width, pboPlot2.Height)
 
         'set up the tooltip
-        _DemoPictureBoxToolTip.AutoPopDelay = 500
-        _DemoPictureBoxToolTip.InitialDelay = 100
-        _DemoPictureBoxToolTip.ReshowDelay = 0
-        _DemoPictureBoxToolTip.ShowAlways = True
+        _PlotToolTip.AutoPopDelay = 500
+        _PlotToolTip.InitialDelay = 100
+        _PlotToolTip.ReshowDelay = 0
+        _PlotToolTip.ShowAlways = True
         global_show_coordinates = True
 
         'assign the pens
@@ -495,7 +495,7 @@ Partial Public Class frmPlot2
         mtxtMax(6) = txtTMax
 
     End Sub
-	Private Sub DemoPictureBox_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot1.MouseMove
+	Private Sub pboPlot1_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot1.MouseMove
 		
 		Dim xcoordinate As Double
 		Dim ycoordinate As Double
@@ -523,14 +523,14 @@ Partial Public Class frmPlot2
 		
 		' An empty tooltip string suppresses the popup while coordinates are off.
 		If Not global_show_coordinates Then
-			_DemoPictureBoxToolTip.SetToolTip(pboPlot1, "")
+			_PlotToolTip.SetToolTip(pboPlot1, "")
 		Else
 			' Chr(13) puts the hint on a second tooltip line.
-			_DemoPictureBoxToolTip.SetToolTip(pboPlot1, "(" & xstring & ", " & ystring & ")" & Chr(13) & "Click to make this point the center of the plotting window.")
+			_PlotToolTip.SetToolTip(pboPlot1, "(" & xstring & ", " & ystring & ")" & Chr(13) & "Click to make this point the center of the plotting window.")
 		End If
 		
 	End Sub
-	Private Sub DemoPictureBox2_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot2.MouseMove
+	Private Sub pboPlot2_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot2.MouseMove
 
 		Dim xcoordinate As Double
 		Dim ycoordinate As Double
@@ -554,9 +554,9 @@ Partial Public Class frmPlot2
 		lblCoordinates.Text = "(" & xstring & ", " & ystring & ")"
 		
 		If Not global_show_coordinates Then
-			_DemoPictureBoxToolTip.SetToolTip(pboPlot2, "")
+			_PlotToolTip.SetToolTip(pboPlot2, "")
 		Else
-			_DemoPictureBoxToolTip.SetToolTip(pboPlot2, "(" & xstring & ", " & ystring & ")" & Chr(13) & "Click to make this point the center of the plotting window.")
+			_PlotToolTip.SetToolTip(pboPlot2, "(" & xstring & ", " & ystring & ")" & Chr(13) & "Click to make this point the center of the plotting window.")
 		End If
 
 	End Sub

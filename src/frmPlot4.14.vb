@@ -329,9 +329,9 @@ Partial Public Class frmPlot4
     ''' <summary>
     ''' This uses the form-level pane flags, not a click location.
     ''' </summary>
-    Private Sub mnuMultipleSolutionsV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultipleSolutions.Click
+    Private Sub mnuMultipleSolutions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultipleSolutions.Click
         MultipleSolutions_Click(mblnInPlot1, mblnInPlot2, mblnInPlot3, mblnInPlot4)
-    End Sub 'mnuMultipleSolutionsV_Click
+    End Sub 'mnuMultipleSolutions_Click
 
     'Given a y range, finds solutions at the end time (ymax) and at the intial time t0
     'Do not use the shift left or shift right options

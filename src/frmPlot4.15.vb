@@ -759,7 +759,7 @@ Partial Public Class frmPlot4
         End If
     End Sub
 
-    Private Sub mnuCenterWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCenterScreen.Click
+    Private Sub mnuCenterScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCenterScreen.Click
         ' Despite the handler name, this handles mnuCenterScreen and delegates to Translate for
         ' the selected graphs.
         Translate(mblnInPlot1, mblnInPlot2, mblnInPlot3, mblnInPlot4)

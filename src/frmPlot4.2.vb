@@ -74,7 +74,7 @@ Partial Public Class frmPlot4
 #Region " Zoom Variables "
     'Variables for Zoom Function
     '#######################################################################
-    Dim _DemoPictureBoxToolTip As New ToolTip
+    Dim _PlotToolTip As New ToolTip
     ''' <summary>
     ''' Each zoom bound has its own stack, so the bounds stay matched only if every zoom step pushes
     ''' and pops all four together. Unlike the Shared text boxes, these stacks belong to each form

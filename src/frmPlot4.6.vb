@@ -3,7 +3,7 @@ Option Explicit On
 Partial Public Class frmPlot4
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmPlot1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPlot4_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         mfrm = Me
         WMin = False
@@ -40,7 +40,7 @@ Partial Public Class frmPlot4
         mintPlotWidth = CInt(Me.pnlMain.Width / 2)
         mintPlotHeight = CInt(Me.pnlMain.Height / 2) - 2
 
-        _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot1, "New")
+        _PlotToolTip.SetToolTip(Me.pboPlot1, "New")
 
         mPbmp1 = New System.Drawing.Bitmap(mintPlotWidth, mintPlotHeight)
         mPbmp2 = New System.Drawing.Bitmap(mintPlotWidth, mintPlotHeight)
@@ -49,10 +49,10 @@ Partial Public Class frmPlot4
 
         ' Delays are in milliseconds: the tip appears after 100 ms and hides after 500 ms.
         ' ShowAlways shows it even when the form is not active.
-        _DemoPictureBoxToolTip.AutoPopDelay = 500
-        _DemoPictureBoxToolTip.InitialDelay = 100
-        _DemoPictureBoxToolTip.ReshowDelay = 0
-        _DemoPictureBoxToolTip.ShowAlways = True
+        _PlotToolTip.AutoPopDelay = 500
+        _PlotToolTip.InitialDelay = 100
+        _PlotToolTip.ReshowDelay = 0
+        _PlotToolTip.ShowAlways = True
 
         global_show_coordinates = True
 
@@ -492,7 +492,7 @@ Partial Public Class frmPlot4
 
     End Sub
 
-    Private Sub DemoPictureBox_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot1.MouseMove
+    Private Sub pboPlot1_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot1.MouseMove
 
         ' Pixel mintPlotWidth - 2 maps to XMax. Example: with XMin -10, XMax 10 and mintPlotWidth
         ' 202, the divisor is 200, so pixel 100 reads 0. A width of 2 makes the divisor zero, and
@@ -514,16 +514,16 @@ Partial Public Class frmPlot4
 
         ' An empty tip clears the tooltip while coordinates are switched off.
         If global_show_coordinates = False Then
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot1, "")
+            _PlotToolTip.SetToolTip(Me.pboPlot1, "")
         Else
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot1, _
+            _PlotToolTip.SetToolTip(Me.pboPlot1, _
                                              "(" & str1Short & ", " & str2Short & ")" & vbCr _
                                              & "Click to make this point the center of the plotting window.")
         End If
 
     End Sub
 
-    Private Sub DemoPictureBox2_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot2.MouseMove
+    Private Sub pboPlot2_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot2.MouseMove
 
         ' This uses the same mapping as panel 1, with panel 2's window. All four panels share
         ' mintPlotWidth and mintPlotHeight.
@@ -538,16 +538,16 @@ Partial Public Class frmPlot4
         Me.lblCoordinates.Text = "(" & str1Short & ", " & str2Short & ")"
 
         If global_show_coordinates = False Then
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot2, "")
+            _PlotToolTip.SetToolTip(Me.pboPlot2, "")
         Else
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot2, _
+            _PlotToolTip.SetToolTip(Me.pboPlot2, _
                                              "(" & str1Short & ", " & str2Short & ")" & vbCr _
                                              & "Click to make this point the center of the plotting window.")
         End If
 
     End Sub
 
-    Private Sub DemoPictureBox3_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot3.MouseMove
+    Private Sub pboPlot3_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot3.MouseMove
 
         ' This uses the same mapping as panel 1, with panel 3's window.
         Dim _X As Double = (global_XMax3 - global_XMin3) * eventArgs.X / (mintPlotWidth - 2) + global_XMin3
@@ -561,16 +561,16 @@ Partial Public Class frmPlot4
         Me.lblCoordinates.Text = "(" & str1Short & ", " & str2Short & ")"
 
         If global_show_coordinates = False Then
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot3, "")
+            _PlotToolTip.SetToolTip(Me.pboPlot3, "")
         Else
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot3, _
+            _PlotToolTip.SetToolTip(Me.pboPlot3, _
                                              "(" & str1Short & ", " & str2Short & ")" & vbCr _
                                              & "Click to make this point the center of the plotting window.")
         End If
 
     End Sub
 
-    Private Sub DemoPictureBox4_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot4.MouseMove
+    Private Sub pboPlot4_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pboPlot4.MouseMove
 
         ' This uses the same mapping as panel 1, with panel 4's window.
         Dim _X As Double = (global_XMax4 - global_XMin4) * eventArgs.X / (mintPlotWidth - 2) + global_XMin4
@@ -584,9 +584,9 @@ Partial Public Class frmPlot4
         Me.lblCoordinates.Text = "(" & str1Short & ", " & str2Short & ")"
 
         If global_show_coordinates = False Then
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot4, "")
+            _PlotToolTip.SetToolTip(Me.pboPlot4, "")
         Else
-            _DemoPictureBoxToolTip.SetToolTip(Me.pboPlot4, _
+            _PlotToolTip.SetToolTip(Me.pboPlot4, _
                                              "(" & str1Short & ", " & str2Short & ")" & vbCr _
                                              & "Click to make this point the center of the plotting window.")
         End If

@@ -20,7 +20,7 @@ Partial Public Class frmRK4
         Me.Close()
     End Sub
 
-    Private Sub frmNewton_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRK4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The flag is set here and cleared both on Cancel and in OnClosing, so it stays false
         ' however the window is closed.
         frmNumerics.mblnfrmRK4Exists = True

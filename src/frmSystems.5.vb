@@ -15,7 +15,7 @@ Partial Public Class frmSystems
         Return False
     End Function
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSystems_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Nothing else in the load runs when the library is missing: End stops the process at
         ' once, without raising any form closing events.
@@ -42,7 +42,7 @@ Partial Public Class frmSystems
         mnu1.ShowShortcut = False
         strMnu = mnu1.Text
         ' ShowShortcut is off so the shortcut is not drawn twice; the text after the tab is shown
-        ' as the shortcut column. mnuEuler_Click matches these full captions, so any caption
+        ' as the shortcut column. mnuPlotWindow_Click matches these full captions, so any caption
         ' change must be made there too.
         mnu1.Text = strMnu & vbTab & "Ctrl+1"
         mnu2.ShowShortcut = False
@@ -989,12 +989,12 @@ Partial Public Class frmSystems
         End Using
     End Sub
 
-    Private Sub mnuEuler_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu1.Click, mnu2.Click, mnu4.Click
+    Private Sub mnuPlotWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu1.Click, mnu2.Click, mnu4.Click
         Dim sText As String
         sText = CType(sender, MenuItem).Text
 
 
-        ' The captions compared here include the tab and shortcut text added in Form1_Load. An
+        ' The captions compared here include the tab and shortcut text added in frmSystems_Load. An
         ' unmatched caption falls through to a message box showing the text.
         Select Case sText
 
@@ -1030,7 +1030,7 @@ Partial Public Class frmSystems
     ''' <summary>
     ''' A file named on the command line is opened as File > Open or Open Environment opens it.
     ''' </summary>
-    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmSystems_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Select Case Path.GetExtension(glbFileName).ToLower
             Case "." & mstrFileExtension
                 StartFileOpen(glbFileName)

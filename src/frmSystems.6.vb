@@ -425,7 +425,7 @@ Partial Public Class frmSystems
     ''' <summary>
     ''' Shared handler for the numerics and plot buttons; the button's caption picks the window.
     ''' </summary>
-    Private Sub btnEuler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNumerical.Click, btnPlot1.Click, btnPlot2.Click, btnPlot4.Click
+    Private Sub btnNumericalOrPlot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNumerical.Click, btnPlot1.Click, btnPlot2.Click, btnPlot4.Click
         Dim strName = CType(sender, Button).Text
         ' If user tries to create second numeric window show  and exit
         ' else start opeartions
@@ -446,7 +446,7 @@ Partial Public Class frmSystems
 
     End Sub
 
-    Private Sub txtSKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtS.KeyPress
+    Private Sub txtS_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtS.KeyPress
 
     End Sub
     ''' <summary>

@@ -185,7 +185,7 @@ Partial Public Class frmSystems
     ''' Wired to LostFocus, not TextChanged, so the check runs when the user leaves the box. On
     ''' empty or invalid input, focus is pulled back and nothing is stored.
     ''' </summary>
-    Private Sub txtU_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtU.LostFocus, txtZ.LostFocus, txtY.LostFocus, txtX.LostFocus, txtW.LostFocus, txtV.LostFocus
+    Private Sub txtU_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtU.LostFocus, txtZ.LostFocus, txtY.LostFocus, txtX.LostFocus, txtW.LostFocus, txtV.LostFocus
         Dim txtSender As TextBox
         Dim functnum As Integer
 
@@ -221,7 +221,7 @@ Partial Public Class frmSystems
     ''' <summary>
     ''' The derivative boxes only lose their spaces here and are not checked on leaving.
     ''' </summary>
-    Private Sub txtUDot_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUDot.LostFocus, txtZDot.LostFocus, txtYDot.LostFocus, txtXDot.LostFocus, txtWDot.LostFocus, txtVDot.LostFocus
+    Private Sub txtUDot_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUDot.LostFocus, txtZDot.LostFocus, txtYDot.LostFocus, txtXDot.LostFocus, txtWDot.LostFocus, txtVDot.LostFocus
         Dim txtSender As TextBox
         txtSender = CType(sender, TextBox)
         txtSender.Text = RemoveSpaces(txtSender.Text)
@@ -273,7 +273,7 @@ Partial Public Class frmSystems
         Number = temp.EvaluateEquation.ToString
         Return True
     End Function
-    Private Sub txtT0_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT0.LostFocus, txtT1.LostFocus
+    Private Sub txtT0_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT0.LostFocus, txtT1.LostFocus
         Dim txtSender As TextBox
         Dim strName As String
 
@@ -301,11 +301,11 @@ Partial Public Class frmSystems
     ''' Checks the shared mtxtS rather than the sender, so mtxtS must already refer to this form's
     ''' step box.
     ''' </summary>
-    Private Sub txtS_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtS.LostFocus
+    Private Sub txtS_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtS.LostFocus
         StepSizeHasValue(mtxtS)
     End Sub
 #End Region
-    Private Sub txtA_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtA.LostFocus, txtB.LostFocus, txtC.LostFocus, txtD.LostFocus, txtF.LostFocus, txtG.LostFocus, txtK.LostFocus, txtL.LostFocus, txtM.LostFocus, txtN.LostFocus, txtO.LostFocus, txtP.LostFocus, txtH.LostFocus, txtI.LostFocus, txtJ.LostFocus, txtQ.LostFocus, txtR.LostFocus
+    Private Sub txtA_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtA.LostFocus, txtB.LostFocus, txtC.LostFocus, txtD.LostFocus, txtF.LostFocus, txtG.LostFocus, txtK.LostFocus, txtL.LostFocus, txtM.LostFocus, txtN.LostFocus, txtO.LostFocus, txtP.LostFocus, txtH.LostFocus, txtI.LostFocus, txtJ.LostFocus, txtQ.LostFocus, txtR.LostFocus
         Dim strNumber As String
         Dim intParameterNumber As Integer
         Dim txtSender As TextBox

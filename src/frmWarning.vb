@@ -27,7 +27,7 @@ Public Class frmWarning
         Me.Close()
     End Sub
 
-    Private Sub frmPrint_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmWarning_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblWarning.Text = "The current settings of" & vbCrLf & "t1 = " & mstrT1 & _
                             vbCrLf & "stepsize = " & mstrStepSize & _
                             vbCrLf & "will " & _
