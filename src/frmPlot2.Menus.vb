@@ -538,7 +538,7 @@ Partial Public Class frmPlot2
         Dim strLabelMin2, strLabelMax2 As String
         Dim myfont As Font
 
-        format.FormatFlags = CType(StringFormatFlags.DirectionVertical, StringFormatFlags)
+        format.FormatFlags = StringFormatFlags.DirectionVertical
 
         If how = RefreshType.Refresh Or how = RefreshType.ShowAll Then
             pnlPlot2.Refresh()

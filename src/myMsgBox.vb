@@ -296,8 +296,7 @@ Partial Friend Class myMsgBox
       BlinkInterval = 1000
       ClientBackColor = SystemColors.Control
       ClientForeColor = SystemColors.ControlText
-      Dim item As New Color
-      ButtonColor = CType(item, Color)
+      ButtonColor = New Color
       TextFont = Nothing
       Select Case closedButtons
          Case MessageBoxButtons.AbortRetryIgnore

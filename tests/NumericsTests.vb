@@ -66,7 +66,7 @@ Public Class NumericsTests
                    Dim numerics As frmNumerics = DirectCast(frmNumerics.mfrm, frmNumerics)
                    Compute(frm, If(method = "Euler", numerics.rbtEuler, If(method = "Heun", numerics.rbtHeun, numerics.rbtRK4)), numerics.rbtTableOfValues)
                    Assert.Contains("The maximum number of calculations, 5000, has been exceeded." & vbCr & "Calculations will stop when t = 0.05", Ui.Dialogs)
-                   Assert.Equal(5000, frmNumerics.mtable_global_number_of_steps)
+                   Assert.Equal(frmNumerics.MAXIMUM_NO_OF_STEPS, frmNumerics.mtable_global_number_of_steps)
                End Sub)
     End Sub
 
