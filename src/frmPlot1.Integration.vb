@@ -801,7 +801,7 @@ Partial Public Class frmPlot1
         Dim j As Integer
         Dim ij As Integer
         Dim slopes(6) As Double
-        Dim oldt1 As Double
+        Dim tolerance As Double
         Dim oldvar_values(6) As Double
         Dim newvar_values(6) As Double
         Dim s2 As String
@@ -831,7 +831,7 @@ Partial Public Class frmPlot1
         Dim variable_values(6) As Double
 
         ' Tolerance for the near-square window test and the magnitude check.
-        oldt1 = 0.0000000001
+        tolerance = 0.0000000001
 
         ' Saved so that the clicked coordinates written below can be undone.
         For i = 0 To 5
@@ -857,20 +857,20 @@ Partial Public Class frmPlot1
         Else
             scale = delta_y
         End If
-        ' When the window width equals its height within oldt1, the mark is shortened by 10%.
-        If (Math.Abs(global_XMax - global_XMin - global_YMax + global_YMin) < oldt1) Then
+        ' When the window width equals its height within tolerance, the mark is shortened by 10%.
+        If (Math.Abs(global_XMax - global_XMin - global_YMax + global_YMin) < tolerance) Then
             scale = 0.9 * scale
         End If
-        Dim newdummy_string As String
-        Dim newdummy As Single
-        Dim newdummy_string1 As String
-        Dim newdummy1 As Single
-        newdummy = mstrXMouseCoordinate
-        newdummy1 = mstrYMouseCoordinate
-        newdummy_string = cboIndependentVariable.SelectedItem.ToString
+        Dim strXVariable As String
+        Dim sngMouseX As Single
+        Dim strYVariable As String
+        Dim sngMouseY As Single
+        sngMouseX = mstrXMouseCoordinate
+        sngMouseY = mstrYMouseCoordinate
+        strXVariable = cboIndependentVariable.SelectedItem.ToString
         ' Axis names t, u, v, w, x, y, z map to t_start and init_variables(0) to (5). If both axes
         ' name the same variable, the y coordinate wins because it is written second.
-        Select Case newdummy_string
+        Select Case strXVariable
             Case "t"
                 mSystem.t_start = mstrXMouseCoordinate
             Case "u"
@@ -886,8 +886,8 @@ Partial Public Class frmPlot1
             Case "z"
                 mSystem.init_variables(5) = mstrXMouseCoordinate
         End Select
-        newdummy_string1 = cboDependentVariable.SelectedItem.ToString
-        Select Case newdummy_string1
+        strYVariable = cboDependentVariable.SelectedItem.ToString
+        Select Case strYVariable
             Case "t"
                 mSystem.t_start = mstrYMouseCoordinate
             Case "u"
@@ -949,15 +949,15 @@ Partial Public Class frmPlot1
         ' shorter than scale in world units.
         mag = System.Math.Sqrt(A * A + B * B + 1)
         '
-        If (Math.Abs(mag) > oldt1) Then
+        If (Math.Abs(mag) > tolerance) Then
             ' Example: A 1, B 2, scale 0.5 gives mag ≈ 2.449 and nunits ≈ 0.204, so the ends sit
             ' at ±(0.204, 0.408) from the click. The ends are converted to pixels because the mark
             ' is drawn straight onto PG, not added to a path.
             nunits = scale / mag
             '
-            ConvertWorldToPixels(newdummy - A * nunits, newdummy1 - B * nunits, _
+            ConvertWorldToPixels(sngMouseX - A * nunits, sngMouseY - B * nunits, _
             x_0, y_0)
-            ConvertWorldToPixels(newdummy + A * nunits, newdummy1 + B * nunits, _
+            ConvertWorldToPixels(sngMouseX + A * nunits, sngMouseY + B * nunits, _
             x_1, y_1)
             '
             If (cboSameLength.Checked = False) Then
@@ -977,7 +977,7 @@ Partial Public Class frmPlot1
                 '
             Else
                 '
-                ConvertWorldToPixels(newdummy, newdummy1, x_dot, y_dot)
+                ConvertWorldToPixels(sngMouseX, sngMouseY, x_dot, y_dot)
                 ' Each half is rescaled to ratio pixels from the click: half the plot width over
                 ' the smaller grid count, less 2. Example: a width of 400 with 10 cells gives 18
                 ' pixels.

@@ -636,7 +636,7 @@ Partial Public Class frmPlot4
     ''' Rotates picIn a quarter turn clockwise into a new H by W bitmap. Pixel (x, y) moves to (H -
     ''' y - 1, x). In a 4 by 2 image, (0, 0) goes to (1, 0) and (3, 1) goes to (0, 3).
     ''' </summary>
-    Private Sub btnRotate_Click(ByVal picIn As System.Drawing.Image, ByRef picOut As System.Drawing.Image)
+    Private Sub RotateQuarterTurn(ByVal picIn As System.Drawing.Image, ByRef picOut As System.Drawing.Image)
         Dim bm As Bitmap
 
         ' Make a bitmap to display the new image.
