@@ -90,9 +90,9 @@ Partial Public Class frmSystems
             ShowMessage(mstrTITLE & " is already running.")
             End
         End If
-        ' The help folder and HelpNamespace are taken from the working directory, like the
-        ' systems.chm check above.
-        mHelpDirectory = Directory.GetCurrentDirectory & "\"
+        ' The help folder is the one that holds the executable, as for spb.dll above, whatever the
+        ' working directory.
+        mHelpDirectory = System.Windows.Forms.Application.StartupPath & "\"
 
         'The code above takes the file name, gets rid of the extension,
         'finds out if there are other processes running with the same name,
@@ -100,13 +100,13 @@ Partial Public Class frmSystems
 
         mmnuHelpWeb = mnuHelpWeb
 
-        If Not File.Exists("systems.chm") Then
+        If Not File.Exists(mHelpDirectory & "systems.chm") Then
             btnHelp.Enabled = False
             mnuHelpHelp.Enabled = False
             mblnHideHelp = True
         End If
 
-        HelpProvider1.HelpNamespace = Directory.GetCurrentDirectory & "\" & _
+        HelpProvider1.HelpNamespace = mHelpDirectory & _
                                         HelpProvider1.HelpNamespace
 
         CheckWebPageFileExists()

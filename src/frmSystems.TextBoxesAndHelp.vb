@@ -595,10 +595,11 @@ Partial Public Class frmSystems
         Const MAX_NO_CHARACTERS_IN_TEXT_FOR_MNU_ITEM As Integer = frmSystems.NO_PARAMETERS
         Dim stwWebPageFile As StreamReader
         Dim strLine As String
-        ' The file name is relative, so it is resolved against the process's current directory.
-        ' Line one holds the URL, and an optional line two holds a label for the menu.
-        If File.Exists("webpage.ini") Then
-            stwWebPageFile = New StreamReader("webpage.ini")
+        ' The file sits beside the executable. Line one holds the URL, and an optional line two
+        ' holds a label for the menu.
+        Dim strIniFile As String = Path.Combine(System.Windows.Forms.Application.StartupPath, "webpage.ini")
+        If File.Exists(strIniFile) Then
+            stwWebPageFile = New StreamReader(strIniFile)
             strLine = stwWebPageFile.ReadLine
             ' ReadLine returns Nothing at end of file, and VB compares Nothing equal to "". So an
             ' empty file and a blank first line both hide the menu item.
