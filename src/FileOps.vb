@@ -173,99 +173,99 @@ Public Class FileOps
 
     fr = New StreamReader(Filename)
     Try
-    firstTime = True
-    ' The window number decides how many size, index and trailing lines follow, so it has to be
-    ' read first.
-    frmSystems.mintWhichPlotWindow = CInt(fr.ReadLine)
-    For i = 0 To 5
-      frmSystems.mSystem.equation(i) = fr.ReadLine()
-      frmSystems.mSystem.variables(i) = CBool(fr.ReadLine())
-      frmSystems.mSystem.init_variables(i) = fr.ReadLine()
-      If frmSystems.mSystem.init_variables(i) = Nothing Then frmSystems.mSystem.init_variables(i) = "0"
-      frmSystems.mSystem.selected(i) = CBool(fr.ReadLine())
-    Next i
-    For i = 0 To 19
-      frmSystems.mSystem.parameters(i) = CBool(fr.ReadLine())
-      frmSystems.mSystem.init_parameters(i) = fr.ReadLine()
-    Next i
-    frmSystems.mSystem.t_start = fr.ReadLine()
-    frmSystems.mSystem.t_end = fr.ReadLine()
-    frmSystems.mSystem.expression = fr.ReadLine()
-    frmSystems.mSystem.exists = True
-    frmSystems.mSystem.comment = fr.ReadLine()
-    frmSystems.mSystem.stepsize = fr.ReadLine()
-    frmSystems.mSystem.expressionselected = CBool(fr.ReadLine())
+      firstTime = True
+      ' The window number decides how many size, index and trailing lines follow, so it has to be
+      ' read first.
+      frmSystems.mintWhichPlotWindow = CInt(fr.ReadLine)
+      For i = 0 To 5
+        frmSystems.mSystem.equation(i) = fr.ReadLine()
+        frmSystems.mSystem.variables(i) = CBool(fr.ReadLine())
+        frmSystems.mSystem.init_variables(i) = fr.ReadLine()
+        If frmSystems.mSystem.init_variables(i) = Nothing Then frmSystems.mSystem.init_variables(i) = "0"
+        frmSystems.mSystem.selected(i) = CBool(fr.ReadLine())
+      Next i
+      For i = 0 To 19
+        frmSystems.mSystem.parameters(i) = CBool(fr.ReadLine())
+        frmSystems.mSystem.init_parameters(i) = fr.ReadLine()
+      Next i
+      frmSystems.mSystem.t_start = fr.ReadLine()
+      frmSystems.mSystem.t_end = fr.ReadLine()
+      frmSystems.mSystem.expression = fr.ReadLine()
+      frmSystems.mSystem.exists = True
+      frmSystems.mSystem.comment = fr.ReadLine()
+      frmSystems.mSystem.stepsize = fr.ReadLine()
+      frmSystems.mSystem.expressionselected = CBool(fr.ReadLine())
 
-    frmSystems.mtxtUMin.Text = fr.ReadLine
-    frmSystems.mtxtUMax.Text = fr.ReadLine
-    frmSystems.mtxtVMin.Text = fr.ReadLine
-    frmSystems.mtxtVMax.Text = fr.ReadLine
-    frmSystems.mtxtWMin.Text = fr.ReadLine
-    frmSystems.mtxtWMax.Text = fr.ReadLine
-    frmSystems.mtxtXMin.Text = fr.ReadLine
-    frmSystems.mtxtXMax.Text = fr.ReadLine
-    frmSystems.mtxtYMin.Text = fr.ReadLine
-    frmSystems.mtxtYMax.Text = fr.ReadLine
-    frmSystems.mtxtZMin.Text = fr.ReadLine
-    frmSystems.mtxtZMax.Text = fr.ReadLine
-    frmSystems.mtxtTMin.Text = fr.ReadLine
-    frmSystems.mtxtTMax.Text = fr.ReadLine
+      frmSystems.mtxtUMin.Text = fr.ReadLine
+      frmSystems.mtxtUMax.Text = fr.ReadLine
+      frmSystems.mtxtVMin.Text = fr.ReadLine
+      frmSystems.mtxtVMax.Text = fr.ReadLine
+      frmSystems.mtxtWMin.Text = fr.ReadLine
+      frmSystems.mtxtWMax.Text = fr.ReadLine
+      frmSystems.mtxtXMin.Text = fr.ReadLine
+      frmSystems.mtxtXMax.Text = fr.ReadLine
+      frmSystems.mtxtYMin.Text = fr.ReadLine
+      frmSystems.mtxtYMax.Text = fr.ReadLine
+      frmSystems.mtxtZMin.Text = fr.ReadLine
+      frmSystems.mtxtZMax.Text = fr.ReadLine
+      frmSystems.mtxtTMin.Text = fr.ReadLine
+      frmSystems.mtxtTMax.Text = fr.ReadLine
 
-    'these determine the size of the window
-    Select Case frmSystems.mintWhichPlotWindow
-      ' Only 1, 2 and 4 are known. Any other value shows a message and reads no lines here.
-      Case 1
-        frmSystems.mPlot1Width = CInt(fr.ReadLine)
-        frmSystems.mPlot1Height = CInt(fr.ReadLine)
-      Case 2
-        frmSystems.mPlot2Width = CInt(fr.ReadLine)
-        frmSystems.mPlot2Height = CInt(fr.ReadLine)
-      Case 4
-        frmSystems.mPlot4Width = CInt(fr.ReadLine)
-        frmSystems.mPlot4Height = CInt(fr.ReadLine)
-      Case Else
-        MsgBox("Problem in LoadEnvFunction")
-    End Select
+      'these determine the size of the window
+      Select Case frmSystems.mintWhichPlotWindow
+        ' Only 1, 2 and 4 are known. Any other value shows a message and reads no lines here.
+        Case 1
+          frmSystems.mPlot1Width = CInt(fr.ReadLine)
+          frmSystems.mPlot1Height = CInt(fr.ReadLine)
+        Case 2
+          frmSystems.mPlot2Width = CInt(fr.ReadLine)
+          frmSystems.mPlot2Height = CInt(fr.ReadLine)
+        Case 4
+          frmSystems.mPlot4Width = CInt(fr.ReadLine)
+          frmSystems.mPlot4Height = CInt(fr.ReadLine)
+        Case Else
+          MsgBox("Problem in LoadEnvFunction")
+      End Select
 
-    'these say who the dependent and independent variables are
-    Select Case frmSystems.mintWhichPlotWindow
-      Case 1
-        frmSystems.mDependentIndex = CInt(fr.ReadLine())
-        frmSystems.mInDependentIndex = CInt(fr.ReadLine())
-      Case 2
-        frmSystems.mDependentIndex1 = CInt(fr.ReadLine())
-        frmSystems.mInDependentIndex1 = CInt(fr.ReadLine())
-        frmSystems.mDependentIndex2 = CInt(fr.ReadLine())
-        frmSystems.mInDependentIndex2 = CInt(fr.ReadLine())
-      Case 4
-        frmSystems.mDependentIndex1 = CInt(fr.ReadLine())
-        frmSystems.mInDependentIndex1 = CInt(fr.ReadLine())
-        frmSystems.mDependentIndex2 = CInt(fr.ReadLine())
-        frmSystems.mInDependentIndex2 = CInt(fr.ReadLine())
-        frmSystems.mDependentIndex3 = CInt(fr.ReadLine())
-        frmSystems.mInDependentIndex3 = CInt(fr.ReadLine())
-        frmSystems.mDependentIndex4 = CInt(fr.ReadLine())
-        frmSystems.mInDependentIndex4 = CInt(fr.ReadLine())
-      Case Else
-        MsgBox("Problem in LoadEnvFunction")
-    End Select
+      'these say who the dependent and independent variables are
+      Select Case frmSystems.mintWhichPlotWindow
+        Case 1
+          frmSystems.mDependentIndex = CInt(fr.ReadLine())
+          frmSystems.mInDependentIndex = CInt(fr.ReadLine())
+        Case 2
+          frmSystems.mDependentIndex1 = CInt(fr.ReadLine())
+          frmSystems.mInDependentIndex1 = CInt(fr.ReadLine())
+          frmSystems.mDependentIndex2 = CInt(fr.ReadLine())
+          frmSystems.mInDependentIndex2 = CInt(fr.ReadLine())
+        Case 4
+          frmSystems.mDependentIndex1 = CInt(fr.ReadLine())
+          frmSystems.mInDependentIndex1 = CInt(fr.ReadLine())
+          frmSystems.mDependentIndex2 = CInt(fr.ReadLine())
+          frmSystems.mInDependentIndex2 = CInt(fr.ReadLine())
+          frmSystems.mDependentIndex3 = CInt(fr.ReadLine())
+          frmSystems.mInDependentIndex3 = CInt(fr.ReadLine())
+          frmSystems.mDependentIndex4 = CInt(fr.ReadLine())
+          frmSystems.mInDependentIndex4 = CInt(fr.ReadLine())
+        Case Else
+          MsgBox("Problem in LoadEnvFunction")
+      End Select
 
 
-    'switch to these to expand
-    frmSystems.mTabIndex = CInt(fr.ReadLine())
-    frmSystems.mchkCoordinatesState = fr.ReadLine
-    frmSystems.mcboDecimals = CInt(fr.ReadLine)
-    frmSystems.mrbtPlot1box = CInt(fr.ReadLine)
-    frmSystems.mcboDirectionFieldX = CInt(fr.ReadLine)
-    frmSystems.mcboDirectionFieldY = CInt(fr.ReadLine)
-    frmSystems.mcboSolutionsH = CInt(fr.ReadLine)
-    frmSystems.mcboSolutionsV = CInt(fr.ReadLine)
-    frmSystems.mcboSameLength = fr.ReadLine
-    frmSystems.mcboVector = fr.ReadLine
-    frmSystems.mcboShowInit = fr.ReadLine
-    frmSystems.mcboPlotForwardAndBackward = fr.ReadLine
-    ' This line exists in the file only for window 4.
-    If frmSystems.mintWhichPlotWindow = 4 Then frmSystems.mcboUp = fr.ReadLine
+      'switch to these to expand
+      frmSystems.mTabIndex = CInt(fr.ReadLine())
+      frmSystems.mchkCoordinatesState = fr.ReadLine
+      frmSystems.mcboDecimals = CInt(fr.ReadLine)
+      frmSystems.mrbtPlot1box = CInt(fr.ReadLine)
+      frmSystems.mcboDirectionFieldX = CInt(fr.ReadLine)
+      frmSystems.mcboDirectionFieldY = CInt(fr.ReadLine)
+      frmSystems.mcboSolutionsH = CInt(fr.ReadLine)
+      frmSystems.mcboSolutionsV = CInt(fr.ReadLine)
+      frmSystems.mcboSameLength = fr.ReadLine
+      frmSystems.mcboVector = fr.ReadLine
+      frmSystems.mcboShowInit = fr.ReadLine
+      frmSystems.mcboPlotForwardAndBackward = fr.ReadLine
+      ' This line exists in the file only for window 4.
+      If frmSystems.mintWhichPlotWindow = 4 Then frmSystems.mcboUp = fr.ReadLine
 
     Finally
       fr.Close()
