@@ -242,10 +242,9 @@ Partial Public Class frmPlot1
                         length1 = CSng(1 / Math.Sqrt(((new_x1 - iXorig) ^ 2) + ((new_y1 - iYorig) ^ 2)))
                         length2 = CSng(1 / Math.Sqrt(((new_x - iXorig) ^ 2) + ((new_y - iYorig) ^ 2)))
 
-                        If Not Single.IsInfinity(length1) AndAlso Not Single.IsInfinity(length2) Then
-                            PG.DrawLine(myPen, iXorig + WorldFactor * (new_x1 - iXorig) * length1, iYorig + WorldFactor * (new_y1 - iYorig) * length1, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2)
-                            If cboVector.Checked Then PlotDot(PG, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2, MyColor.Brown, 4)
-                        End If
+                        If Single.IsInfinity(length1) Or Single.IsInfinity(length2) Then Continue For
+                        PG.DrawLine(myPen, iXorig + WorldFactor * (new_x1 - iXorig) * length1, iYorig + WorldFactor * (new_y1 - iYorig) * length1, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2)
+                        If cboVector.Checked Then PlotDot(PG, iXorig + WorldFactor * (new_x - iXorig) * length2, iYorig + WorldFactor * (new_y - iYorig) * length2, MyColor.Brown, 4)
                     End If
 
                 End If 'IF abs(sngMagnitude) > FACTOR

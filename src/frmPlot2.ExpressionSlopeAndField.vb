@@ -852,12 +852,11 @@ RestoreSlopeValues:
                         ' of the two halves.
                         sngDiameter = CSng(1.0 / Math.Sqrt((sngX - sngX4) ^ 2 + (sngY - sngY4) ^ 2))
                         sngScale = CSng(1.0 / Math.Sqrt((sngX3 - sngX4) ^ 2 + (sngY3 - sngY4) ^ 2))
-                        If Not Single.IsInfinity(sngDiameter) And Not Single.IsInfinity(sngScale) Then
-                            PG.DrawLine(myPen, sngX4 + sngScale2 * (sngX - sngX4) * sngDiameter, sngY4 + sngScale2 * (sngY - sngY4) * sngDiameter, _
-                                                sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale)
-                            If cboVector.Checked = True Then
-                                Call PlotDot(PG, sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale, MyColor.Brown, 4.0F)
-                            End If
+                        If Single.IsInfinity(sngDiameter) Or Single.IsInfinity(sngScale) Then Continue For
+                        PG.DrawLine(myPen, sngX4 + sngScale2 * (sngX - sngX4) * sngDiameter, sngY4 + sngScale2 * (sngY - sngY4) * sngDiameter, _
+                                            sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale)
+                        If cboVector.Checked = True Then
+                            Call PlotDot(PG, sngX4 + sngScale2 * (sngX3 - sngX4) * sngScale, sngY4 + sngScale2 * (sngY3 - sngY4) * sngScale, MyColor.Brown, 4.0F)
                         End If
                     End If
                 End If

@@ -753,15 +753,15 @@ Partial Public Class frmPlot4
 				' 400 with 10 arrows gives 0.5*400/10 - 2 = 18.
 				sngUnitVectorLength = CSng((0.5 * mintPlotWidth / System.Math.Min(MAX_ARROWS1, MAX_ARROWS2)) - 2)
 				ConvertWorldToPixels(CSng(sngRelativeXCenter), CSng(sngRelativeYCenter), sngXCenter, sngYCenter, dblXViewMin, dblXViewMax, dblYViewMin, dblYViewMax)
-				If (sngXOld <> sngXCenter Or sngYOld <> sngYCenter) And (sngXNew <> sngXCenter Or sngYNew <> sngYCenter) Then
-					'unit vector
-					sngRelativeXOld = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXOld - sngXCenter, 2) + System.Math.Pow(sngYOld - sngYCenter, 2)))
-					sngRelativeYNew = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXNew - sngXCenter, 2) + System.Math.Pow(sngYNew - sngYCenter, 2)))
-					'draw with old colors, anything with this color is unaffected by a change in colors
-					PG.DrawLine(myPen, sngXCenter + (sngUnitVectorLength * (sngXOld - sngXCenter) * sngRelativeXOld), sngYCenter + (sngUnitVectorLength * (sngYOld - sngYCenter) * sngRelativeXOld), sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew))
-					If cboVector.Checked = True Then
-						PlotDot(PG, sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew), MyColor.Brown, 4)
-					End If
+				'unit vector
+				sngRelativeXOld = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXOld - sngXCenter, 2) + System.Math.Pow(sngYOld - sngYCenter, 2)))
+				sngRelativeYNew = CSng(1 / System.Math.Sqrt(System.Math.Pow(sngXNew - sngXCenter, 2) + System.Math.Pow(sngYNew - sngYCenter, 2)))
+				' At a rest point both ends fall on the click and there is no direction to draw.
+				If Single.IsInfinity(sngRelativeXOld) Or Single.IsInfinity(sngRelativeYNew) Then GoTo RestoreValues
+				'draw with old colors, anything with this color is unaffected by a change in colors
+				PG.DrawLine(myPen, sngXCenter + (sngUnitVectorLength * (sngXOld - sngXCenter) * sngRelativeXOld), sngYCenter + (sngUnitVectorLength * (sngYOld - sngYCenter) * sngRelativeXOld), sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew))
+				If cboVector.Checked = True Then
+					PlotDot(PG, sngXCenter + (sngUnitVectorLength * (sngXNew - sngXCenter) * sngRelativeYNew), sngYCenter + (sngUnitVectorLength * (sngYNew - sngYCenter) * sngRelativeYNew), MyColor.Brown, 4)
 				End If
 			End If
 		End If
