@@ -762,9 +762,9 @@ Public Class EQParser
                                 ReDim Preserve fParamCount(funcCount)
                                 ReDim Preserve funcPar(funcCount)
                                 ReDim Preserve fParamCountUpdate(funcCount)
+                            Else
+                                fParamCountUpdate(funcCount - 1) -= 1
                             End If
-                        Else
-                            fParamCountUpdate(funcCount - 1) -= 1
                         End If
                     End If
 
@@ -1735,6 +1735,12 @@ Public Class EQParser
                             valueOps(ptr + 5) = m_functionList(operationLoc(ptr)).EvaluateFunction(valueOps(ptr + 1), valueOps(ptr + 2), valueOps(ptr + 3), valueOps(ptr + 4))
                         Case 5
                             valueOps(ptr + 6) = m_functionList(operationLoc(ptr)).EvaluateFunction(valueOps(ptr + 1), valueOps(ptr + 2), valueOps(ptr + 3), valueOps(ptr + 4), valueOps(ptr + 5))
+                        Case 25
+                            valueOps(ptr + 26) = m_functionList(operationLoc(ptr)).EvaluateFunction(valueOps(ptr + 1), valueOps(ptr + 2), valueOps(ptr + 3), valueOps(ptr + 4), valueOps(ptr + 5), _
+                                valueOps(ptr + 6), valueOps(ptr + 7), valueOps(ptr + 8), valueOps(ptr + 9), valueOps(ptr + 10), _
+                                valueOps(ptr + 11), valueOps(ptr + 12), valueOps(ptr + 13), valueOps(ptr + 14), valueOps(ptr + 15), _
+                                valueOps(ptr + 16), valueOps(ptr + 17), valueOps(ptr + 18), valueOps(ptr + 19), valueOps(ptr + 20), _
+                                valueOps(ptr + 21), valueOps(ptr + 22), valueOps(ptr + 23), valueOps(ptr + 24), valueOps(ptr + 25))
                     End Select
 
                     numParam = m_functionList(operationLoc(ptr)).m_numParams
@@ -1942,7 +1948,7 @@ Public Class EQParser
                     size = m_variableList(count1).s_variableID.Length
 
                     If size + ptr - 1 > eqLength Then
-                        count1 = m_variableListSize
+                        Continue For
                     Else
                         ' Only IDs of exactly the token's length are compared. With variables "x"
                         ' and "xy", the token "xy" is checked only against "xy".
@@ -1968,6 +1974,7 @@ Public Class EQParser
                     size = m_constantList(count1).s_constantID.Length
                     If (size + ptr) <= eqLength Then
                         replacement = ConvertDoubleToString(m_constantList(count1).s_constantValue)
+                        If replacement.Chars(0) = ChrW(45) Then replacement = "~" & replacement.Substring(1)
                         length = replacement.Length
                         If m_constantList(count1).s_constantID.Equals(tempEQ.Substring(ptr, size)) Then
                             tempEQ = (tempEQ.Substring(0, ptr) & replacement & tempEQ.Substring(ptr + size))
