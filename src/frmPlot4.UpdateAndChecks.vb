@@ -21,6 +21,7 @@ Partial Public Class frmPlot4
         If temptxtS.Text.Length = 0 Then
             MsgBox("Please enter a value for 's'.")
             temptxtS.Focus()
+            Return False
         Else
             ' ValidNumber hands back the checked text in strNumber. The size test below uses that
             ' text, not the box.

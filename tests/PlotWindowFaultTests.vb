@@ -90,6 +90,17 @@ Public Class PlotWindowFaultTests
     End Sub
 
     <Fact>
+    Public Sub Plot4EmptyStepIsAskedForAndTheLastStepKept()
+        Ui.Run(Sub()
+                   Dim plot As Form = Main.OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), 4)
+                   Box(plot, "txtS").Text = ""
+                   Main.Click(plot, "Plot")
+                   Assert.Contains("Please enter a value for 's'.", Ui.Dialogs)
+                   Assert.True(Main.BluePixels(plot) > 100)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Plot4AbortStopsAFamilyOfSolutions()
         Ui.Run(Sub()
                    Dim plot As Form = OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), 4)
