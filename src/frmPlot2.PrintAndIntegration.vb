@@ -162,7 +162,7 @@ Partial Public Class frmPlot2
             CapArea = New Rectangle(pnlMain.Left, pnlMain.Top, pnlMain.Width, pnlMain.Height)
         End If
 
-        bmp = New Bitmap(CapArea.Right, CapArea.Bottom)
+        bmp = New Bitmap(CapArea.Width, CapArea.Height)
 
         grGraph = Graphics.FromImage(bmp)
 

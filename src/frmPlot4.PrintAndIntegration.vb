@@ -109,7 +109,7 @@ Partial Public Class frmPlot4
         End If
 
         'Create a bitmap 
-        Dim Scrn As Bitmap = New Bitmap(ScreenSize.Right, ScreenSize.Bottom)
+        Dim Scrn As Bitmap = New Bitmap(ScreenSize.Width, ScreenSize.Height)
 
         'Get the graphics from the image
         Dim grfxScreen As Graphics = Graphics.FromImage(Scrn)

@@ -20,10 +20,12 @@ Public Class WebAndCaptureTests
                                      print.btnAccept.PerformClick()
                                  End Sub
                    Ui.FileName = path
+                   plot.Location = New Point(40, 30)
                    Main.Click(plot, "Print")
                    Assert.True(File.Exists(path))
                    Using bmp As New Bitmap(path)
                        Assert.True(Main.BluePixels(bmp) > 100)
+                       Assert.Equal(plot.Size, bmp.Size)
                    End Using
                End Sub)
         File.Delete(path)
