@@ -206,7 +206,9 @@ Partial Public Class frmPlot1
         End If
 
         Dim temporary_bitmap As New Bitmap(pboPlot.Width, pboPlot.Height)
+        temporary_bitmap.Dispose()
         temporary_bitmap = New Bitmap(pboPlot.Width, pboPlot.Height)
+        temporary_bitmap.Dispose()
 
         ' All drawing goes onto mPbmp, the same bitmap the picture box shows. Earlier curves stay
         ' until ClearGraphics replaces it.
@@ -319,10 +321,12 @@ Partial Public Class frmPlot1
         End If
 
         Dim temporary_bmp As New Bitmap(pboPlot.Width, pboPlot.Height)
+        temporary_bmp.Dispose()
         temporary_bmp = New Bitmap(pboPlot.Width, pboPlot.Height)
         pboPlot.Image = temporary_bmp
         Dim temporary_graPhic_object As Graphics = Graphics.FromImage(temporary_bmp)
         ' The fresh blank bitmap becomes mPbmp, so the next Plot starts from an empty picture.
+        If mPbmp IsNot Nothing Then mPbmp.Dispose()
         mPbmp = temporary_bmp
 
     End Sub 'ClearGraphics
@@ -726,6 +730,8 @@ Partial Public Class frmPlot1
         ' Skipped when the box has no area, such as when minimized, because a zero-size Bitmap
         ' throws.
         If pboPlot.Width * pboPlot.Height = 0 Then Exit Sub
+        ' The clear below puts up a new bitmap before anything is painted, so the old one can go.
+        If mPbmp IsNot Nothing Then mPbmp.Dispose()
         mPbmp = New Bitmap(pboPlot.Width, pboPlot.Height)
         RefreshScreen(False) ' clears screen and plots axes
         PlaceControls()

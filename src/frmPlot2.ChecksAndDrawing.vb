@@ -758,6 +758,7 @@ Partial Public Class frmPlot2
                 pbmp = New System.Drawing.Bitmap(mintPlotWidth, mintPlotHeight) 'base this on the picture we want to draw
                 'Get a graphics object based on the picture box.
                 G = pboPlot1.CreateGraphics
+                pbmp.Dispose()
                 pbmp = New System.Drawing.Bitmap(mintPlotWidth, mintPlotHeight)
                 pboPlot1.Image = pbmp
 
@@ -765,16 +766,19 @@ Partial Public Class frmPlot2
 
                 ' Plot draws on mPbmp1, so storing the new bitmap here is what makes the next plot
                 ' start from a blank image.
+                If mPbmp1 IsNot Nothing Then mPbmp1.Dispose()
                 mPbmp1 = pbmp
             Case blnInPlot2
                 'Create the bitmap.
                 pbmp = New System.Drawing.Bitmap(mintPlotWidth, mintPlotHeight)   'base this on the picture we want to draw
                 'Get a graphics object based on the picture box.
                 G = pboPlot2.CreateGraphics
+                pbmp.Dispose()
                 pbmp = New System.Drawing.Bitmap(mintPlotWidth, mintPlotHeight)
                 pboPlot2.Image = pbmp
                 G2 = System.Drawing.Graphics.FromImage(pbmp)
 
+                If mPbmp2 IsNot Nothing Then mPbmp2.Dispose()
                 mPbmp2 = pbmp
             Case Else
                 MsgBox("Problem in Clear Graphics")

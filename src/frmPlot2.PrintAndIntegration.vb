@@ -293,13 +293,17 @@ Partial Public Class frmPlot2
         End If
 
         ' Both bitmaps are replaced at the new size and their old contents are dropped. That is
-        ' why both plots are redrawn below.
+        ' why both plots are redrawn below. The old bitmaps stay on screen until then.
+        Dim old_bitmaps() As Bitmap = {mPbmp1, mPbmp2}
         mPbmp1 = New Bitmap(mintPlotWidth, mintPlotHeight)
         mPbmp2 = New Bitmap(mintPlotWidth, mintPlotHeight)
         Dim blnEraseBackground As Boolean = False
         ' The two boolean pairs select plot 1 and then plot 2.
         RefreshScreen(blnEraseBackground, True, False)
         RefreshScreen(blnEraseBackground, False, True)
+        For Each old_bitmap As Bitmap In old_bitmaps
+            If old_bitmap IsNot Nothing Then old_bitmap.Dispose()
+        Next
         PlaceControls()
 
         'This causes form to repaint now, rather than waiting

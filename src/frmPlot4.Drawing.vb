@@ -42,6 +42,7 @@ Partial Public Class frmPlot4
         new_pbmp2 = New Bitmap(mintPlotWidth, mintPlotHeight)
         new_pbmp3 = New Bitmap(mintPlotWidth, mintPlotHeight)
         new_pbmp4 = New Bitmap(mintPlotWidth, mintPlotHeight)
+        new_pbmp1.Dispose() : new_pbmp2.Dispose() : new_pbmp3.Dispose() : new_pbmp4.Dispose()
         Dim PathE As New Drawing2D.GraphicsPath
         Dim PathF As New Drawing2D.GraphicsPath
         Dim PathF1 As New Drawing2D.GraphicsPath
@@ -102,6 +103,7 @@ Partial Public Class frmPlot4
         new_pbmp2 = New Bitmap(mintPlotWidth, mintPlotHeight)
         new_pbmp3 = New Bitmap(mintPlotWidth, mintPlotHeight)
         new_pbmp4 = New Bitmap(mintPlotWidth, mintPlotHeight)
+        new_pbmp1.Dispose() : new_pbmp2.Dispose() : new_pbmp3.Dispose() : new_pbmp4.Dispose()
         ' Drawing goes onto the existing panel bitmaps, so earlier curves stay visible. Only
         ' ClearGraphics swaps in a blank bitmap.
         pboPlot1.Image = mPbmp1

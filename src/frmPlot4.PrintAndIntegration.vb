@@ -207,6 +207,8 @@ Partial Public Class frmPlot4
             If mintPlotWidth * mintPlotHeight = 0 Then
                 Exit Sub
             End If
+            ' The old bitmaps stay on screen until each plot's clear below puts up a new one.
+            Dim old_bitmaps() As Bitmap = {mPbmp1, mPbmp2, mPbmp3, mPbmp4}
             mPbmp1 = New Bitmap(mintPlotWidth, mintPlotHeight)
             mPbmp2 = New Bitmap(mintPlotWidth, mintPlotHeight)
             mPbmp3 = New Bitmap(mintPlotWidth, mintPlotHeight)
@@ -216,6 +218,9 @@ Partial Public Class frmPlot4
             RefreshScreen(False, False, True, False, False)
             RefreshScreen(False, False, False, True, False)
             RefreshScreen(False, False, False, False, True)
+            For Each old_bitmap As Bitmap In old_bitmaps
+                If old_bitmap IsNot Nothing Then old_bitmap.Dispose()
+            Next
 
             ' Controls are placed after the bitmaps are rebuilt because their positions depend on
             ' mintPlotWidth.

@@ -100,6 +100,25 @@ Public Class PlotWindowFaultTests
                End Sub)
     End Sub
 
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    <InlineData(4)>
+    Public Sub RefreshAndResizeReleaseTheBitmapsTheyReplace(ByVal window As Integer)
+        Ui.Run(Sub()
+                   Dim plot As Form = OpenPlot(Main.Accept("y", "-x", "1", "0", "10"), window)
+                   Dim pbo As PictureBox = DirectCast(Box(plot, If(window = 1, "pboPlot", "pboPlot1")), PictureBox)
+                   Dim shown As Image = pbo.Image
+                   Main.Click(plot, "Refresh")
+                   Assert.Throws(Of ArgumentException)(Function() shown.Width)
+                   shown = pbo.Image
+                   plot.Width += 40
+                   Application.DoEvents()
+                   Assert.NotSame(shown, pbo.Image)
+                   Assert.Throws(Of ArgumentException)(Function() shown.Width)
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub Plot4AbortStopsAFamilyOfSolutions()
         Ui.Run(Sub()
